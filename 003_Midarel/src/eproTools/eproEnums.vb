@@ -1,0 +1,4 @@
+Imports Midarel
+Namespace Global.eproTools
+
+End Namespace

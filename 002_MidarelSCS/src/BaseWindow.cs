@@ -152,7 +152,7 @@ namespace Midarel.SCS
             sb.AppendLine(
                 string.Format(
                     this.MessageManager.GetMessage((int)MessageID.SummaryPingResult),
-                    checkCount, successCount, checkCount - successCount, (checkCount - successCount) / checkCount));
+                    checkCount, successCount, checkCount - successCount, (checkCount - successCount) * 100 / checkCount));
 
             #endregion
 

@@ -2,6 +2,7 @@ namespace Midarel.SCS
 {
 	using System;
 	using System.Collections.Generic;
+	using System.ComponentModel;
 	using System.Windows.Forms;
 	using System.IO;
 	using System.Net;
@@ -543,7 +544,7 @@ namespace Midarel.SCS
 				switch(eventType)
 				{
 						// ドキュメント完了
-						case EventType.DocumentComplete:
+						case EventType.DownloadSuccess:
 							_progress.Close();
 							
 							CorrespondenceModel currentModel = (CorrespondenceModel)TargetModelComboBox.SelectedValue;
@@ -586,7 +587,7 @@ namespace Midarel.SCS
 							break;
 							
 						// ダウンロード失敗
-						case EventType.DownloadFailed:
+						case EventType.DownloadFailure:
 							_progress.Close();
 							
 							// ダウンロードが失敗しました
@@ -687,7 +688,7 @@ namespace Midarel.SCS
 			server.SystemType = _systemType;
 			server.ServerType = currentModel.TargetServerType;
 			server.Address = IpAddressNetworkBox.Text;
-			server.Operation = TargetOperations.Download;
+			server.Operation = (int)Operation.Download;
 			server.SetParameter("SystemDefault", currentModel);
 			
 			// SCSダウンロード

@@ -1120,7 +1120,7 @@ namespace Midarel.SCS
             this.MonthlyReportGrid.Reentrant = true;
             this.MonthlyReportGrid.Size = new System.Drawing.Size(393, 356);
             this.MonthlyReportGrid.TabIndex = 2;
-            this.MonthlyReportGrid.Tag = NameEditGridTypes.MonthlyReport;
+            this.MonthlyReportGrid.Tag = NameEditGridTypes.Monthly;
             this.MonthlyReportGrid.AfterCellUpdate += new Infragistics.Win.UltraWinGrid.CellEventHandler(this.Grid_AfterCellUpdate);
             this.MonthlyReportGrid.AfterEnterEditMode += new System.EventHandler(this.Grid_AfterEnterEditMode);
             this.MonthlyReportGrid.CellChange += new Infragistics.Win.UltraWinGrid.CellEventHandler(this.Grid_CellChange);

@@ -585,7 +585,7 @@ namespace Midarel.SCS
                 NameEditGridsColumns index = (NameEditGridsColumns)e.Cell.Column.Index;
 
                 //表示名称で処理
-                if (index == NameEditGridsColumns.DisplayName)
+                if (index == NameEditGridsColumns.AfterName)
                 {
                     int textByteCount = System.Text.Encoding.UTF8.GetByteCount(e.Cell.Text);
                     if (e.Cell.Column.MaxLength < textByteCount)
@@ -655,7 +655,7 @@ namespace Midarel.SCS
                 NameEditGridsColumns index = (NameEditGridsColumns)grid.ActiveCell.Column.Index;
 
                 //表示名称で処理
-                if (index == NameEditGridsColumns.DisplayName)
+                if (index == NameEditGridsColumns.AfterName)
                 {
                     string value = grid.ActiveCell.Text;
                     //除外文字が入っていたら警告
@@ -702,7 +702,7 @@ namespace Midarel.SCS
 
                 NameEditGridsColumns index = (NameEditGridsColumns)e.Cell.Column.Index;
                 //表示名称で処理
-                if (index == NameEditGridsColumns.DisplayName)
+                if (index == NameEditGridsColumns.AfterName)
                 {
                     string value = e.Cell.Text;
                     //入力がなければ抜ける
@@ -758,7 +758,7 @@ namespace Midarel.SCS
                 NameEditGridsColumns index = (NameEditGridsColumns)e.Cell.Column.Index;
 
                 //表示名称で処理
-                if (index == NameEditGridsColumns.DisplayName)
+                if (index == NameEditGridsColumns.AfterName)
                 {
                     string key = string.Empty;
                     if (grid.Equals(this.FloorGrid))

@@ -53,5 +53,27 @@ namespace Midarel.SCS
         [Value(null)] M501 = 501,                          //未知の製品仕様ビットです。
 
         #endregion
+
+        #region SCS
+
+        [Value(null)] Error002 = 2,                          //ファイルが壊れているので開けません。
+        [Value(null)] Error003 = 3,                          //{0} が見つかりません。
+        [Value(null)] Information021 = 21,                          //システム名称（PACE_PlusW）
+        [Value(null)] Information022 = 22,                          //システム名称（Mirage_W）
+        [Value(null)] Information023 = 23,                          //システム名称（Bellezza_W）
+        [Value(null)] Information024 = 24,                          //システム名称（Mirage_High）
+        [Value(null)] Question101 = 101,                          //保存しますか？
+        [Value(null)] Question102 = 102,                          //終了しますか？
+        [Value(null)] Warning104 = 104,                          //{0} に使用できない文字が含まれています。
+        [Value(null)] Question105 = 105,                          //変更を保存しますか？
+        [Value(null)] Warning106 = 106,                          //同じ名称が既に使われています。
+        [Value(null)] Information107 = 107,                          //言語の変更は再起動後に有効になります。
+        [Value(null)] StartPingResult = 901,                          //{0} に Ping を送信しています
+        [Value(null)] SuccessPingResult = 902,                          //{0} からの応答: 時間 ={1}ms TTL={2}
+        [Value(null)] EndPingResult = 903,                          //{0} の Ping 統計
+        [Value(null)] SummaryPingResult = 904,                          //送信 = {0}、受信 = {1}、損失 = {2} ({3}% の損失)
+        [Value(null)] UnHandleExecption = 999,                          //予期しないエラーが発生しました。
+
+        #endregion
     }
 }

@@ -37,6 +37,7 @@ End Enum
 
 
 Public Enum SignalLogics
+    None = -1
     Negative
     Positive
 End Enum
@@ -193,6 +194,8 @@ Public Enum ServerTypes
     Stbn09ul
     Stbn10e
     TouchScreenTypeCT
+    TWA_Down
+    Old
 End Enum
 
 Public Enum BackupScheduleTypes
@@ -265,6 +268,26 @@ Public Enum SystemTypes
     <ValueAttribute("BACnet AAC")> BACnetAAC = 33
     <ValueAttribute("LonWorks")> LonWorks = 40
     <ValueAttribute("Modbus")> Modbus = 50
+    <ValueAttribute("DSPS")> DSPS = 60
+    <ValueAttribute("ASPS")> ASPS = 61
+    <ValueAttribute("MSPS")> MSPS = 62
+    <ValueAttribute("BMS")> BMS = 63
+    <ValueAttribute("CSIS")> CSIS = 70
+    <ValueAttribute("F2NSS")> F2NSS = 71
+    <ValueAttribute("CODEM2")> CODEM2 = 72
+    <ValueAttribute("F2NTA")> F2NTA = 73
+    <ValueAttribute("CM9x FRAMs")> CM9xFRAMs = 80
+    <ValueAttribute("CM10x FRAMs")> CM10xFRAMs = 81
+    <ValueAttribute("CM11x FRAMs")> CM11xFRAMs = 82
+    <ValueAttribute("CM12x TS")> CM12xTS = 83
+    <ValueAttribute("ThermoSight Center")> ThermoSightCenter = 90
+    <ValueAttribute("WIFI Controller")> WIFIController = 100
+    <ValueAttribute("GM")> GM = 110
+    <ValueAttribute("PACE Plus W")> PACE_PlusW = 120
+    <ValueAttribute("Mirage W")> Mirage_W = 121
+    <ValueAttribute("Bellezza W")> Bellezza_W = 122
+    <ValueAttribute("Mirage High")> Mirage_High = 123
+    <ValueAttribute("Unknown")> Unknown = 999
 End Enum
 
 ''' <summary>

@@ -124,6 +124,10 @@ Public Enum CountryTypes
   ''' 北美型
   ''' </summary>
   NorthAmerica = 2
+  ''' <summary>
+  ''' 国内型
+  ''' </summary>
+  Domestic = 3
 End Enum
 
 ''' <summary>
@@ -416,6 +420,14 @@ End Enum
   ''' 改名
   ''' </summary>
   Rename = 64
+  ''' <summary>
+  ''' 目录
+  ''' </summary>
+  Directory = 128
+  ''' <summary>
+  ''' 展开
+  ''' </summary>
+  Unpacking = 256
 End Enum
 
 ''' <summary>
@@ -533,6 +545,13 @@ Public Enum FormatAreas
   Field = 4
   Source = 5
   Footer = 6
+  Data = 7
+  Unit = 8
+  Total = 9
+  Message = 10
+  Application = 11
+  Infomation = 12
+  Block = 13
 End Enum
 
 ''' <summary>

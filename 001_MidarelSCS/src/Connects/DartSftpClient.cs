@@ -71,7 +71,7 @@ namespace Midarel.SCS.Connects
         /// <summary>
         /// FTP サーバー転送のファイルの種類。
         /// </summary>
-        public FileType FileType { get; set; }
+        public PSC.Framework.Net.Ftp.FileType FileType { get; set; }
 
         /// <summary>
         /// ファイルの送受信に使用する文字コード。

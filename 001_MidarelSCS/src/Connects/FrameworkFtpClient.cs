@@ -92,7 +92,7 @@ namespace Midarel.SCS.Connects
         /// <summary>
         /// FTP サーバー転送のファイルの種類。
         /// </summary>
-        public FileType FileType
+        public PSC.Framework.Net.Ftp.FileType FileType
         {
             get
             {

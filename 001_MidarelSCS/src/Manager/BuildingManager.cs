@@ -3,8 +3,6 @@ using System.Text;
 using System.IO;
 using Midarel.Entity;
 using Midarel.Manager;
-using Midarel.Common.Enums;
-using Midarel.Common.Extension;
 using PSC.Framework.Util;
 
 namespace Midarel.SCS.Manager {

@@ -1,6 +1,6 @@
 using System;
-using VALRIVIA.Framework.Serialization;
-using VALRIVIA.Framework.Util;
+using PSC.Framework.Serialization;
+using PSC.Framework.Util;
 using Midarel.SCS.Entity;
 using System.IO;
 

@@ -1,4 +1,4 @@
-using VALRIVIA.Framework.Collections;
+using PSC.Framework.Collections;
 using Midarel.Common.Util;
 using Midarel.Entity;
 using Midarel.SCS.Entity;
@@ -7,7 +7,7 @@ using System;
 using System.IO;
 using System.Collections.Generic;
 using System.Linq;
-using VALRIVIA.Framework.Util;
+using PSC.Framework.Util;
 
 namespace Midarel.SCS.Manager
 {

@@ -1,4 +1,4 @@
-using VALRIVIA.Framework.Serialization;
+using PSC.Framework.Serialization;
 using Midarel.Common.Util;
 using Midarel.Entity;
 using Midarel.Manager;

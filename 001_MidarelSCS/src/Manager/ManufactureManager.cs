@@ -1,7 +1,7 @@
 using System.Collections.Generic;
 using System.IO;
-using VALRIVIA.Framework.Net;
-using VALRIVIA.Framework.Net.Ftp;
+using PSC.Framework.Net;
+using PSC.Framework.Net.Ftp;
 using Midarel.Entity;
 using Midarel.Manager;
 using FileMode=System.IO.FileMode;
@@ -47,7 +47,7 @@ namespace Midarel.SCS.Manager
         }
 
         /// <summary>
-        /// <see cref="VALRIVIA.Framework.Net.Ftp.FtpFile"/>[] のメソッド
+        /// <see cref="PSC.Framework.Net.Ftp.FtpFile"/>[] のメソッド
         /// </summary>
         /// <param name="files"></param>
         public void Move(FtpFile[] files)

@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
-using VALRIVIA.Framework.Util;
+using PSC.Framework.Util;
 using Midarel.Entity;
 using Midarel.Manager;
 using Midarel.SCS.Entity;

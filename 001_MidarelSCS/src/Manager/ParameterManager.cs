@@ -1,5 +1,5 @@
-using VALRIVIA.Framework.Serialization;
-using VALRIVIA.Framework.Util;
+using PSC.Framework.Serialization;
+using PSC.Framework.Util;
 using Midarel.SCS.Entity;
 using System.IO;
 

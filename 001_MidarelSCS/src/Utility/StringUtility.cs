@@ -1,6 +1,5 @@
 using System.Linq;
 using System;
-using Midarel.Common.Enums;
 
 namespace Midarel.SCS.Utility {
    public class StringUtility {

@@ -290,7 +290,7 @@ Namespace Entity
                 ' name makes GetEncoding throw ArgumentException, and Nothing makes it throw
                 ' ArgumentNullException, so a bad Charset only shows up when this property is
                 ' read.
-                Return System.Text.Encoding.GetEncoding(Me.Charset)
+                Return System.Text.Encoding.GetEncoding(Me.SystemCharset)
             End Get
         End Property
 
@@ -301,7 +301,7 @@ Namespace Entity
         ''' <value>文字コード</value>
         ''' <returns>文字コード</returns>
         ''' <remarks></remarks>
-        Public Property Charset() As String
+        Public Property SystemCharset() As String
             Get
                 ' The default is "utf-8". Any string is accepted here without checking. The
                 ' Encoding property is what finds out whether the name is valid.

@@ -142,7 +142,7 @@ Namespace Entity
 
       For Each settings As ControllerSettingCollection In list
         For Each setting As ControllerSettingEntity In settings
-          If setting.Item(source) Then
+          If setting.IsConnected(source) Then
             setting.CopyConnectSystem(source, destination)
           End If
         Next

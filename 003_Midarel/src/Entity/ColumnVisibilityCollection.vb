@@ -13,7 +13,7 @@ Namespace Entity
         ''' <summary>
         ''' Appends at the end. The list is not re-sorted.
         ''' </summary>
-        Public Sub Add(ByVal index As Int32, ByVal visible As Boolean)
+        Public Overloads Sub Add(ByVal index As Int32, ByVal visible As Boolean)
             Me.Add(New ColumnVisibilityEntity(index, visible))
         End Sub
 

@@ -3,7 +3,7 @@ Namespace Entity
     ''' A list of ControlLinkEntity whose Clone copies every element, not just the list.
     ''' </summary>
     Public Class ControlLinkCollection
-        Inherits VALRIVIA.Framework.Collections.GenericCollection(Of ControlLinkEntity)
+        Inherits PSC.Framework.Collections.GenericCollection(Of ControlLinkEntity)
         Implements ICloneable
 
         Public Function GetEntity(ByVal target As ControlLinkEntity) As ControlLinkEntity

@@ -3,7 +3,7 @@ Namespace Entity
     ''' A list of ControlObjectEntity whose Clone copies every element, not just the list.
     ''' </summary>
     Public Class ControlObjectCollection
-        Inherits VALRIVIA.Framework.Collections.GenericCollection(Of ControlObjectEntity)
+        Inherits PSC.Framework.Collections.GenericCollection(Of ControlObjectEntity)
         Implements ICloneable
 
         Public Function GetEntity(ByVal target As ControlObjectEntity) As ControlObjectEntity

@@ -3,7 +3,7 @@ Namespace Entity
     ''' A list of ControlPartnerEntity whose Clone copies every element, not just the list.
     ''' </summary>
     Public Class ControlPartnerCollection
-        Inherits VALRIVIA.Framework.Collections.GenericCollection(Of ControlPartnerEntity)
+        Inherits PSC.Framework.Collections.GenericCollection(Of ControlPartnerEntity)
         Implements ICloneable
 
         Public Function GetEntity(ByVal target As ControlPartnerEntity) As ControlPartnerEntity

@@ -3,7 +3,7 @@ Namespace Entity
     ''' A list of ControlPriorityEntity whose Clone calls each element's Clone.
     ''' </summary>
     Public Class ControlPriorityCollection
-        Inherits VALRIVIA.Framework.Collections.GenericCollection(Of ControlPriorityEntity)
+        Inherits PSC.Framework.Collections.GenericCollection(Of ControlPriorityEntity)
         Implements ICloneable
 
         Public Function GetEntity(ByVal target As ControlPriorityEntity) As ControlPriorityEntity

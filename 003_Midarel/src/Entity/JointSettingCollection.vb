@@ -16,6 +16,9 @@ Namespace Entity
 
 #Region " 定数 "
 
+        ''' <summary>
+        ''' First number handed out by GetNewUnitNo when the collection holds no settings.
+        ''' </summary>
         Private Const StartNo As Integer = 2000
 
 #End Region
@@ -40,6 +43,11 @@ Namespace Entity
         ''' 関連付けシーケンスで使用する新しい No を返します
         ''' </summary>
         ''' <returns>新しい No</returns>
+        ''' <remarks>
+        ''' The settings are copied into a new collection and sorted, so the order of this
+        ''' collection is left as it is. The result is one more than the No of the last item after
+        ''' sorting.
+        ''' </remarks>
         Public Function GetNewUnitNo() As Integer
             Dim no As Integer = 0
 
@@ -63,6 +71,8 @@ Namespace Entity
         ''' </summary>
         ''' <param name="no">削除対象の JointSetting 機 No</param>
         Public Sub RemoveNo(ByVal no As Integer)
+            ' Only the first match is removed. Exit For is needed because RemoveAt shifts later
+            ' items down and the loop bound was fixed at the old Count.
             For i As Integer = 0 To MyBase.Count - 1
                 If MyBase.Item(i).No = no Then
                     RemoveAt(i)
@@ -75,8 +85,11 @@ Namespace Entity
         ''' 指定された外機 No の 全 Joint ユニットを削除します(一括)
         ''' </summary>
         ''' <param name="outdoorNo">削除対象の室外機 No</param>
+        ''' <remarks>削除するとレポート画面での表示が狂ってしまうため、室外機単位でも削除関数を追加</remarks>
         Public Sub RemoveByOutdoorNo(ByVal outdoorNo As Integer)
             ' コレクション要素数より MyBase.Item の no を取得する時のオフセット (RemoveAt により要素数が減るので) 
+            ' Example: with A(5), B(5), C(7) and outdoorNo 5, the loop reads index 0, then 0, then 0,
+            ' and removes A and B.
             Dim iRemoveCount As Integer = 0
             Dim jointitem As JointSetting
             For i As Integer = 0 To MyBase.Count - 1
@@ -96,6 +109,9 @@ Namespace Entity
             Return CType(CloneableClone(), JointSettingCollection)
         End Function
 
+        ''' <summary>
+        ''' Adds setting.Clone of each item rather than the item itself.
+        ''' </summary>
         Private Function CloneableClone() As Object Implements System.ICloneable.Clone
             Dim c As New JointSettingCollection
             For Each item As JointSetting In Me

@@ -60,7 +60,7 @@ Namespace Entity
         ''' <summary>
         ''' Copies both fields into a new instance. Name is a String, so sharing it is harmless.
         ''' </summary>
-        Private Function ICloneable_Clone() As Object Implements System.ICloneable.Clone
+        Private Function CloneableClone() As Object Implements System.ICloneable.Clone
             Return New LevelEntity(Me._use, Me._name)
         End Function
     End Class

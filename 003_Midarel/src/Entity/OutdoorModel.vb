@@ -593,7 +593,7 @@ Namespace Entity
     ''' objects with the original.
     ''' </summary>
     Public Class OutdoorCapacityCollection
-        Inherits VALRIVIA.Framework.Collections.GenericCollection(Of OutdoorCapacity)
+        Inherits PSC.Framework.Collections.GenericCollection(Of OutdoorCapacity)
         Implements ICloneable
 
         Public Function Clone() As OutdoorCapacityCollection
@@ -768,7 +768,7 @@ Namespace Entity
     ''' OutdoorModelコレクションを表します。
     ''' </summary>
     Public Class OutdoorModelCollection
-        Inherits VALRIVIA.Framework.Collections.GenericCollection(Of OutdoorModel)
+        Inherits PSC.Framework.Collections.GenericCollection(Of OutdoorModel)
         Implements ICloneable
 
         ''' <summary>

@@ -69,7 +69,7 @@ Namespace Entity
     ''' Clone copies every table, including its own Epc array.
     ''' </summary>
     Public Class ParameterTableCollection
-        Inherits VALRIVIA.Framework.Collections.GenericCollection(Of ParameterTable)
+        Inherits PSC.Framework.Collections.GenericCollection(Of ParameterTable)
         Implements ICloneable
 
         Public Function Clone() As ParameterTableCollection

@@ -196,7 +196,7 @@ Namespace Entity
     ''' Clone copies every model into a new collection in the same order.
     ''' </summary>
     Public Class PmvModelCollection
-        Inherits VALRIVIA.Framework.Collections.GenericCollection(Of PmvModel)
+        Inherits PSC.Framework.Collections.GenericCollection(Of PmvModel)
         Implements ICloneable
 
         Public Function Clone() As PmvModelCollection

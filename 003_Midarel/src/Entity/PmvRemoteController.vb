@@ -192,7 +192,7 @@ Namespace Entity
     ''' RemoteControllerコレクションを表します。
     ''' </summary>
     Public Class RemoteControllerCollection
-        Inherits VALRIVIA.Framework.Collections.GenericCollection(Of RemoteController)
+        Inherits PSC.Framework.Collections.GenericCollection(Of RemoteController)
         Implements ICloneable
         ''' <summary>
         ''' Clone copies every controller, including its image and metafile lists.

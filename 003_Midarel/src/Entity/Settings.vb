@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports System.Xml.Serialization
-Imports pscFramework.Common.Attributes
-Imports pscFramework.Net.Entity
+Imports PSC.Framework.Attribute
+Imports PSC.Framework.Net
 
 Namespace Entity
 ''' <summary>

@@ -133,7 +133,7 @@ Namespace Entity
     ''' システムモデルコレクションを表します。
     ''' </summary>
     Public Class SystemModelCollection
-        Inherits VALRIVIA.Framework.Collections.GenericCollection(Of SystemModel)
+        Inherits PSC.Framework.Collections.GenericCollection(Of SystemModel)
         Implements ICloneable
 
         ''' <summary>

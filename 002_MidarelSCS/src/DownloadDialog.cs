@@ -478,6 +478,7 @@ namespace Midarel.SCS
 					if(!string.IsNullOrEmpty(f.SelectedIpAddress))
 					{
 						IpAddressNetworkBox.Text = f.SelectedIpAddress;
+						ChangeButtonEnabled();
 					}
 				}
 			}

@@ -118,10 +118,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         public UltraGridBand(string key, int parentIndex)
         {
-            Key = key;
         }
 
-        internal string Key { get; private set; }
         public ColumnsCollection Columns { get { return _columns; } }
     }
 

@@ -13,6 +13,7 @@ namespace Midarel.SCS.Connects
         /// <summary>
         /// 応答のバイト配列から、指定した規格のインターフェース情報を初期化します。
         /// ヘッダーの後に Ethernet、WiFi の順で MAC アドレス、IP アドレス、ネットマスクが並びます。
+        /// 応答が短く IP アドレスに届かない場合は 0.0.0.0 とします。
         /// </summary>
         /// <param name="standard">ネットワーク規格。</param>
         /// <param name="buffer">UDP メッセージのバイト配列。</param>
@@ -20,7 +21,10 @@ namespace Midarel.SCS.Connects
         {
             int offset = Constants.HeaderLength + ((int)standard - 1) * Constants.AddressLength + Constants.PhysicalAddressLength;
             byte[] address = new byte[Constants.IPAddressLength];
-            Array.Copy(buffer, offset, address, 0, address.Length);
+            if (buffer.Length >= offset + address.Length)
+            {
+                Array.Copy(buffer, offset, address, 0, address.Length);
+            }
             this._address = new IPAddress(address);
         }
 

@@ -160,6 +160,7 @@ namespace Midarel.SCS.Grids
 					}
 					break;
 				case SystemTypes.WIFIController:
+				case SystemTypes.GM:
 					return GetMaxLengthForWifiControl();
 			}						
 			return 0;

@@ -30,8 +30,6 @@ namespace Midarel.SCS.Manager
                 
                 _tabControl.TabPages.Clear();
 
-                _tabPages.Iterate(x => x.Visible = false);
-
                 NameEditGridTypes[] targets = null;
                 if (system == SystemTypes.GM)
                 {
@@ -54,12 +52,7 @@ namespace Midarel.SCS.Manager
 
                 targets.Iterate(x =>
                 {
-                    _tabPages[x.ToInt()].Visible = true;
-                });
-
-                _tabPages.Where(x => x.Visible == true).Iterate(x =>
-                {
-                    _tabControl.TabPages.Add(x);
+                    _tabControl.TabPages.Add(_tabPages[x.ToInt()]);
                 });
             }
             finally

@@ -76,6 +76,9 @@ namespace PSC.Framework.UI.Forms.Control
 
         protected override void OnLoad(EventArgs e)
         {
+            // Mono sizes an auto-sized ToolStripPanel to one flow line of its strips, which hides every row
+            // below the first; without AutoSize the panel's own layout gives it the height of all its rows.
+            if (Type.GetType("Mono.Runtime") != null) FreeToolStripPanels(Controls);
             new ControlManager(this) { Resource = CultureEntity.ControlResource }.Load();
             new StatusStripManager(this) { Resource = CultureEntity.StatusBarResource }.Load();
             base.OnLoad(e);
@@ -86,6 +89,15 @@ namespace PSC.Framework.UI.Forms.Control
         {
             if (SavePosition) StorePosition();
             base.OnFormClosed(e);
+        }
+
+        private static void FreeToolStripPanels(System.Windows.Forms.Control.ControlCollection controls)
+        {
+            foreach (System.Windows.Forms.Control control in controls)
+            {
+                if (control is ToolStripPanel && control.Controls.Count > 1) control.AutoSize = false;
+                FreeToolStripPanels(control.Controls);
+            }
         }
 
         #region Position

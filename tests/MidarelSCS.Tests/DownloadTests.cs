@@ -1,0 +1,95 @@
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Threading;
+using Midarel.Controller;
+using Midarel.Entity;
+using Midarel.SCS.Controller;
+using Midarel.SCS.Entity;
+using Midarel.SCS.Manager;
+using PSC.Framework.Net.Ftp;
+using Xunit;
+
+namespace Midarel.SCS.Tests
+{
+    /// <summary>
+    /// Download (job 7) through OperationController and CommandManager with config/Command.xml. Needs the controller
+    /// stand-in (stubs/controller/start.sh) on 127.0.0.1:21, as build-and-test.sh starts it.
+    /// </summary>
+    public class DownloadTests
+    {
+        private static string NewFolder()
+        {
+            return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
+        }
+
+        /// <summary>Downloads from address into folder and gives the last status event and the progress messages.</summary>
+        private static EventType Download(string address, string folder, List<string> progress)
+        {
+            CorrespondenceModel model = new CorrespondenceModelManager().Read().GetCorrespondenceModel(SystemTypes.ThermoSightCenter, 1);
+            ServerEntity server = new ServerEntity { SystemType = SystemTypes.ThermoSightCenter, ServerType = model.TargetServerType, Address = address, Operation = (int)Operation.Download };
+            server.SetParameter("SystemDefault", model);
+            EventType last = EventType.DownloadStart;
+            ManualResetEvent done = new ManualResetEvent(false);
+            OperationController controller = new OperationController();
+            controller.Messages = new Dictionary<string, string> { { "Download", "downloading" }, { "Failure", "failed" }, { "Complete", "done" } };
+            controller.ProgressChanged += (s, e) => { lock (progress) progress.Add(e.UserState as string); };
+            controller.StatusChanged += (s, e) =>
+            {
+                last = (EventType)e.EventType;
+                if (last != EventType.DownloadStart) done.Set();
+            };
+            controller.BeginDownload(server, folder);
+            Assert.True(done.WaitOne(90000), "no end of download");
+            return last;
+        }
+
+        [Fact]
+        public void DownloadBringsTheControllersDefFilesIntoAnEmptiedFolder()
+        {
+            string folder = NewFolder();
+            File.WriteAllText(Path.Combine(folder, "STALE.DEF"), "old");
+            List<string> progress = new List<string>();
+
+            Assert.Equal(EventType.DownloadSuccess, Download("127.0.0.1", folder, progress));
+
+            string[] names = Directory.GetFiles(folder).Select(Path.GetFileName).ToArray();
+            Assert.Contains("FLOOR_NAME.DEF", names);
+            Assert.DoesNotContain("STALE.DEF", names);
+            Assert.All(names, name => Assert.EndsWith(".DEF", name));
+            Assert.Contains("downloading", progress);
+        }
+
+        [Fact]
+        public void DownloadFailsWhenNothingListensAtTheAddress()
+        {
+            Assert.Equal(EventType.DownloadFailure, Download("127.0.0.2", NewFolder(), new List<string>()));
+        }
+
+        [Fact]
+        public void MappingTakesTheTemplatesDefFilesOnly()
+        {
+            string folder = NewFolder();
+            ManufactureManager manager = new ManufactureManager { WorkDirectory = folder };
+            manager.Load("DEF");
+            manager.Move(new[] { new FtpFile(new MemoryStream(new byte[] { 0x31 }), "/tsc/FLOOR_NAME.DEF"), new FtpFile(new MemoryStream(), "/tsc/notes.txt") });
+
+            Assert.Equal(new[] { "FLOOR_NAME.DEF" }, Directory.GetFiles(folder).Select(Path.GetFileName).ToArray());
+            Assert.Equal("1", File.ReadAllText(Path.Combine(folder, "FLOOR_NAME.DEF")));
+        }
+
+        [Fact]
+        public void UploadTakesTheMappedFilesInMappingOrder()
+        {
+            string folder = NewFolder();
+            foreach (string name in new[] { "FLOOR_NAME.DEF", "HISTORY.TXT", "MAP.DEF", "Information.xml" })
+            {
+                File.WriteAllText(Path.Combine(folder, name), "1");
+            }
+            ManufactureManager manager = new ManufactureManager { WorkDirectory = folder };
+            manager.Load("DEF");
+
+            Assert.Equal(new[] { "MAP.DEF", "FLOOR_NAME.DEF" }, manager.Upload("/tsc").Select(x => x.Name).ToArray());
+        }
+    }
+}

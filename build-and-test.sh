@@ -17,7 +17,7 @@ run_tests() {
   passed=$((passed + ${total:-0} - ${fail:-0} - ${errors:-0})); failed=$((failed + ${fail:-0} + ${errors:-0}))
 }
 for dll in tests/*/bin/Release/*.Tests.dll; do
-  run_tests mono "$runner" "$dll" -noshadow -notrait Network=namespace
+  run_tests xvfb-run -a mono "$runner" "$dll" -noshadow -notrait Network=namespace
 done
 run_tests bash stubs/controller/search-net.sh run mono "$runner" tests/MidarelSCS.Tests/bin/Release/MidarelSCS.Tests.dll -noshadow -trait Network=namespace
 echo "$passed passed, $failed failed"

@@ -2,6 +2,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Threading;
+using System.Windows.Forms;
 using Midarel.Controller;
 using Midarel.Entity;
 using Midarel.SCS.Controller;
@@ -23,8 +24,11 @@ namespace Midarel.SCS.Tests
             return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
         }
 
-        /// <summary>Downloads from address into folder and gives the last status event and the progress messages.</summary>
-        private static EventType Download(string address, string folder, List<string> progress)
+        /// <summary>
+        /// Downloads from address into folder and gives the last status event and the progress messages; with a debug
+        /// window, the actions go to it through its message loop as in secret mode.
+        /// </summary>
+        private static EventType Download(string address, string folder, List<string> progress, DebugWindow debug = null)
         {
             CorrespondenceModel model = new CorrespondenceModelManager().Read().GetCorrespondenceModel(SystemTypes.ThermoSightCenter, 1);
             ServerEntity server = new ServerEntity { SystemType = SystemTypes.ThermoSightCenter, ServerType = model.TargetServerType, Address = address, Operation = (int)Operation.Download };
@@ -39,8 +43,17 @@ namespace Midarel.SCS.Tests
                 last = (EventType)e.EventType;
                 if (last != EventType.DownloadStart) done.Set();
             };
+            if (debug != null)
+            {
+                controller.SynchronizingObject = debug;
+                controller.ActionExecution += debug.ActionExecution;
+            }
             controller.BeginDownload(server, folder);
-            Assert.True(done.WaitOne(90000), "no end of download");
+            for (int wait = 0; !done.WaitOne(50); wait += 50)
+            {
+                Assert.True(wait < 90000, "no end of download");
+                Application.DoEvents();
+            }
             return last;
         }
 
@@ -58,6 +71,21 @@ namespace Midarel.SCS.Tests
             Assert.DoesNotContain("STALE.DEF", names);
             Assert.All(names, name => Assert.EndsWith(".DEF", name));
             Assert.Contains("downloading", progress);
+        }
+
+        [Fact]
+        public void DebugWindowLogsEachActionOfADownload()
+        {
+            using (DebugWindow debug = new DebugWindow())
+            {
+                Assert.NotEqual(System.IntPtr.Zero, debug.Handle);
+                Assert.Equal(EventType.DownloadSuccess, Download("127.0.0.1", NewFolder(), new List<string>(), debug));
+
+                string log = debug.Controls.Find("DebugTextBox", true)[0].Text;
+                Assert.Contains("Address=127.0.0.1 Service=Ftp Request=login", log);
+                Assert.Contains("Request=logoff", log);
+                Assert.DoesNotContain("(Exception)", log);
+            }
         }
 
         [Fact]

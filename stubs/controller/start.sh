@@ -1,7 +1,9 @@
 #!/usr/bin/env bash
 # Stand-in for the central controller (a device, not rebuilt): Debian's FTP server python3-pyftpdlib on
 # 127.0.0.1:21, serving a writable temp copy of data/ with the user and password that config/Command.xml logs in
-# with. Traffic stays on loopback. Needs root (port 21).
+# with, and a private sshd of Debian's openssh-server on 127.0.0.1:22 serving the same copy over SFTP (chrooted
+# into it, so the script's paths hold; no shell) to the local user midarel-sftp, made here, for the SFTP models.
+# Traffic stays on loopback. Needs root (ports 21 and 22, the user, the chroot).
 #   start.sh          start in the background (pid file in $RUN) and wait until the port answers
 #   start.sh stop     stop what start.sh started
 # Environment: CONTROLLER_DATA (folder to serve, default data/ beside this script), CONTROLLER_RUN (state folder).
@@ -10,6 +12,7 @@ HERE="$(cd "$(dirname "$0")" && pwd)"
 DATA="${CONTROLLER_DATA:-$HERE/data}"
 RUN="${CONTROLLER_RUN:-/tmp/midarel-controller}"
 FTP_USER=midarel FTP_PASSWORD=midarel
+SSH_USER=midarel-sftp SSH_PASSWORD=midarel
 
 # waits until 127.0.0.1:$1 accepts a connection
 await() {
@@ -29,8 +32,25 @@ service() {
 case "${1:-start}" in
 start)
   [ -d "$RUN/root" ] || { mkdir -p "$RUN/root"; [ ! -d "$DATA" ] || cp -r "$DATA/." "$RUN/root/"; }
+  # The copy, but for its top (the chroot, which sshd wants root's), belongs to $SSH_USER and its group (setgid
+  # folders, umask 002), so the FTP server (root) and the SFTP user can each write what the other wrote.
+  id -u $SSH_USER >/dev/null 2>&1 ||
+    useradd --system --user-group --no-create-home --home-dir / --shell /usr/sbin/nologin $SSH_USER
+  echo "$SSH_USER:$SSH_PASSWORD" | chpasswd
+  chown root: "$RUN/root"; chmod 755 "$RUN/root"
+  find "$RUN/root" -mindepth 1 -exec chown $SSH_USER: {} + -exec chmod g+w {} + -type d -exec chmod g+s {} +
+  [ -f "$RUN/ssh_host_key" ] || ssh-keygen -q -t ed25519 -N '' -f "$RUN/ssh_host_key"
+  mkdir -p -m 755 /run/sshd
+  printf '%s\n' "ListenAddress 127.0.0.1" "Port 22" "HostKey $RUN/ssh_host_key" "PidFile none" "UsePAM no" \
+    "PasswordAuthentication yes" "KbdInteractiveAuthentication no" "PubkeyAuthentication no" "AllowUsers $SSH_USER" \
+    "ChrootDirectory /mnt" "ForceCommand internal-sftp" "Subsystem sftp internal-sftp" >"$RUN/sshd_config"
+  umask 002
   service ftp 21 /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 21 -w -d "$RUN/root" -u $FTP_USER -P $FTP_PASSWORD
-  echo "controller stand-in: ftp://127.0.0.1:21 serving $RUN/root" ;;
+  # sshd refuses a chroot below a world-writable folder (/tmp), so it runs in its own mount namespace with the copy
+  # bound over /mnt, which nobody else sees.
+  service sshd 22 unshare --mount --propagation private \
+    sh -c 'mount --bind "$0/root" /mnt && exec /usr/sbin/sshd -D -e -f "$0/sshd_config"' "$RUN"
+  echo "controller stand-in: ftp://127.0.0.1:21 and sftp://127.0.0.1:22 serving $RUN/root" ;;
 stop)
   for file in "$RUN"/*.pid; do
     [ -f "$file" ] || continue

@@ -28,6 +28,8 @@ namespace Midarel.SCS.Manager
             {
                 _tabControl.SuspendLayout();
                 
+                // Mono's Clear throws when a page past the first is selected and holds the focus: focus the tab strip first.
+                _tabControl.Focus();
                 _tabControl.TabPages.Clear();
 
                 NameEditGridTypes[] targets = null;
@@ -66,6 +68,7 @@ namespace Midarel.SCS.Manager
             {
                 _tabControl.SuspendLayout();
 
+                _tabControl.Focus();
                 _tabControl.TabPages.Clear();
                 _tabPages.Iterate(x =>
                 {

@@ -76,9 +76,10 @@ namespace PSC.Framework.UI.Forms.Control
 
         protected override void OnLoad(EventArgs e)
         {
-            // Mono sizes an auto-sized ToolStripPanel to one flow line of its strips, which hides every row
-            // below the first; without AutoSize the panel's own layout gives it the height of all its rows.
-            if (Type.GetType("Mono.Runtime") != null) FreeToolStripPanels(Controls);
+            // Mono lays out a ToolStripPanel of several rows badly: auto-sized, it takes the height of one flow
+            // line, which cuts off the rows below the first; and a stretched strip of a lower row, laid out first
+            // at width 0, can be left at the top of the panel (under the first row) by the X11 driver.
+            if (Type.GetType("Mono.Runtime") != null) FixToolStripPanels(Controls);
             new ControlManager(this) { Resource = CultureEntity.ControlResource }.Load();
             new StatusStripManager(this) { Resource = CultureEntity.StatusBarResource }.Load();
             base.OnLoad(e);
@@ -91,12 +92,33 @@ namespace PSC.Framework.UI.Forms.Control
             base.OnFormClosed(e);
         }
 
-        private static void FreeToolStripPanels(System.Windows.Forms.Control.ControlCollection controls)
+        /// <summary>Sizes horizontal panels of several strips by their own layout and keeps each strip in its row.</summary>
+        private static void FixToolStripPanels(System.Windows.Forms.Control.ControlCollection controls)
         {
             foreach (System.Windows.Forms.Control control in controls)
             {
-                if (control is ToolStripPanel && control.Controls.Count > 1) control.AutoSize = false;
-                FreeToolStripPanels(control.Controls);
+                ToolStripPanel panel = control as ToolStripPanel;
+                if (panel != null && panel.Controls.Count > 1 && panel.Orientation == Orientation.Horizontal)
+                {
+                    panel.AutoSize = false;
+                    foreach (System.Windows.Forms.Control strip in panel.Controls)
+                    {
+                        strip.LocationChanged += KeepInRow;
+                        KeepInRow(strip, EventArgs.Empty);
+                    }
+                }
+                FixToolStripPanels(control.Controls);
+            }
+        }
+
+        private static void KeepInRow(object sender, EventArgs e)
+        {
+            System.Windows.Forms.Control strip = (System.Windows.Forms.Control)sender;
+            ToolStripPanel panel = strip.Parent as ToolStripPanel;
+            if (panel == null || strip.Width == 0) return;
+            foreach (ToolStripPanelRow row in panel.Rows)
+            {
+                if (Array.IndexOf(row.Controls, strip) >= 0 && strip.Top != row.Bounds.Top) strip.Top = row.Bounds.Top;
             }
         }
 

@@ -6,9 +6,10 @@ set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build Midarel.slnx -c Release -nologo -v q
+export CONTROLLER_RUN="$(mktemp -d)"
+trap 'bash stubs/controller/start.sh stop; bash stubs/controller/search-net.sh down' EXIT
 bash stubs/controller/start.sh
 bash stubs/controller/search-net.sh up
-trap 'bash stubs/controller/start.sh stop; bash stubs/controller/search-net.sh down' EXIT
 runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 status=0 passed=0 failed=0
 run_tests() {

@@ -3,7 +3,6 @@ using System.Windows.Forms;
 using System.Diagnostics;
 using System.Threading;
 
-
 using Midarel.SCS.Manager;
 
 namespace Midarel.SCS

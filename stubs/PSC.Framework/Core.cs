@@ -33,14 +33,10 @@ namespace PSC.Framework.Collections
         /// <summary>This collection as a plain list.</summary>
         protected IList List { get { return this; } }
 
-        /// <summary>The copy that the derived class's ICloneable gives, else a shallow copy.</summary>
+        /// <summary>The copy that the derived class's ICloneable gives.</summary>
         protected object CloneableClone()
         {
-            ICloneable cloneable = this as ICloneable;
-            if (cloneable != null) return cloneable.Clone();
-            GenericCollection<T> copy = (GenericCollection<T>)Activator.CreateInstance(GetType());
-            copy.AddRange(this);
-            return copy;
+            return ((ICloneable)this).Clone();
         }
     }
 }

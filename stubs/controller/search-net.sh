@@ -22,7 +22,7 @@ up)
     ip -n "$1" route add 224.0.0.0/4 dev "$2"
   done
   : >$LOG
-  nohup ip netns exec $CTL python3 -u "$(dirname "$0")/search-responder.py" scs-ctl >$LOG 2>&1 &
+  nohup ip netns exec $CTL /usr/bin/python3 -u "$(dirname "$0")/search-responder.py" scs-ctl >$LOG 2>&1 &
   for _ in $(seq 50); do grep -q answering $LOG && exit 0; sleep 0.1; done
   cat $LOG >&2; exit 1 ;;
 down)

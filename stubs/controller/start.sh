@@ -26,7 +26,7 @@ service() {
   if [ -f "$RUN/$name.pid" ] && kill -0 "$(cat "$RUN/$name.pid")" 2>/dev/null; then return; fi
   "$@" >"$RUN/$name.log" 2>&1 &
   echo $! >"$RUN/$name.pid"
-  await "$port" || { cat "$RUN/$name.log" >&2; return 1; }
+  await "$port" && kill -0 "$(cat "$RUN/$name.pid")" 2>/dev/null || { cat "$RUN/$name.log" >&2; return 1; }
 }
 
 case "${1:-start}" in
@@ -58,6 +58,7 @@ stop)
     kill "$pid" 2>/dev/null || continue
     for _ in $(seq 50); do kill -0 "$pid" 2>/dev/null || break; sleep 0.1; done
   done
-  rm -rf "$RUN/root" ;;
+  rm -rf "$RUN/root"
+  userdel $SSH_USER 2>/dev/null || true ;;
 *) echo "usage: $0 [start|stop]" >&2; exit 2 ;;
 esac

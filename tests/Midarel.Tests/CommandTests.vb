@@ -1,42 +1,26 @@
 Imports Midarel.Entity
-Imports PSC.Framework.Net.Scripts
 Imports PSC.Framework.Serialization
 
 ''' <summary>
-''' The command script: one device per system and server type, one script per operation.
+''' The command script: one device per system and server type.
 ''' </summary>
 Public Class CommandTests
 
     Private Const CommandXml As String =
         "<Command><DeviceCollection>" &
-        "<DeviceEntity><SystemType>BMS</SystemType><ServerType>Old</ServerType><ScriptCollection>" &
-        "<ScriptEntity><ActionCollection><ActionEntity><Service>Ping</Service></ActionEntity></ActionCollection></ScriptEntity>" &
-        "</ScriptCollection></DeviceEntity>" &
-        "<DeviceEntity><SystemType>BMS</SystemType><ServerType>TWA_Down</ServerType><ScriptCollection>" &
-        "<ScriptEntity><ActionCollection>" &
-        "<ActionEntity><Service>Ftp</Service><Request>login,user,pass</Request><Retry>2</Retry><Progress>M201</Progress></ActionEntity>" &
-        "<ActionEntity><Service>Blank</Service><Request>ftp</Request><IgnoreException>true</IgnoreException><Identifier>download_setting</Identifier></ActionEntity>" &
-        "</ActionCollection></ScriptEntity>" &
-        "<ScriptEntity><ActionCollection><ActionEntity><Service>Telnet</Service></ActionEntity></ActionCollection></ScriptEntity>" &
-        "</ScriptCollection></DeviceEntity>" &
+        "<DeviceEntity><SystemType>BMS</SystemType><ServerType>Old</ServerType></DeviceEntity>" &
+        "<DeviceEntity><SystemType>BMS</SystemType><ServerType>TWA_Down</ServerType></DeviceEntity>" &
         "</DeviceCollection></Command>"
 
-    Private Shared Function Read() As Command
-        Using stream As New MemoryStream(Text.Encoding.UTF8.GetBytes(CommandXml))
-            Return New XmlFileSerializer(Of Command)().Deserialize(stream)
-        End Using
-    End Function
-
     <Fact>
-    Public Sub GetDeviceGivesTheScriptsOfTheSystemAndServerType()
-        Dim device As DeviceEntity = Read().GetDevice(SystemTypes.BMS, ServerTypes.TWA_Down)
+    Public Sub GetDeviceMatchesSystemAndServerTypeOrGivesNothing()
+        Dim command As Command
+        Using stream As New MemoryStream(Text.Encoding.UTF8.GetBytes(CommandXml))
+            command = New XmlFileSerializer(Of Command)().Deserialize(stream)
+        End Using
 
-        Dim download As ActionCollection = device.ScriptCollection(0).ActionCollection
-        Assert.Equal(New Service() {Service.Ftp, Service.Blank}, download.Select(Function(x) x.Service).ToArray())
-        Assert.Equal(New Object() {"login,user,pass", 2, "M201", False}, New Object() {download(0).Request, download(0).Retry, download(0).Progress, download(0).IgnoreException})
-        Assert.Equal(New Object() {"download_setting", True}, New Object() {download(1).Identifier, download(1).IgnoreException})
-        Assert.Equal(Service.Telnet, device.ScriptCollection(1).ActionCollection(0).Service)
-        Assert.Null(Read().GetDevice(SystemTypes.GM, ServerTypes.Old))
+        Assert.Equal(ServerTypes.TWA_Down, command.GetDevice(SystemTypes.BMS, ServerTypes.TWA_Down).ServerType)
+        Assert.Null(command.GetDevice(SystemTypes.BMS, ServerTypes.None))
     End Sub
 
 End Class

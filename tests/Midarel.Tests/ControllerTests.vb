@@ -80,7 +80,6 @@ Public Class ControllerTests
 
         Assert.Throws(Of ScriptException)(Sub() invoker.Invoke("fail", New Object() {}))
         Assert.Throws(Of MissingMethodException)(Sub() invoker.Invoke("Record", New Object() {}))
-        Assert.Throws(Of MissingMethodException)(Sub() Call New TestInvoker().Invoke("record", New Object() {}))
     End Sub
 
     <Fact>

@@ -19,52 +19,14 @@ namespace Midarel.SCS.Tests
     /// </summary>
     public class DownloadTests
     {
-        private static string NewFolder()
-        {
-            return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
-        }
-
-        /// <summary>
-        /// Downloads from address into folder and gives the last status event and the progress messages; with a debug
-        /// window, the actions go to it through its message loop as in secret mode.
-        /// </summary>
-        private static EventType Download(string address, string folder, List<string> progress, DebugWindow debug = null)
-        {
-            CorrespondenceModel model = new CorrespondenceModelManager().Read().GetCorrespondenceModel(SystemTypes.ThermoSightCenter, 1);
-            ServerEntity server = new ServerEntity { SystemType = SystemTypes.ThermoSightCenter, ServerType = model.TargetServerType, Address = address, Operation = (int)Operation.Download };
-            server.SetParameter("SystemDefault", model);
-            EventType last = EventType.DownloadStart;
-            ManualResetEvent done = new ManualResetEvent(false);
-            OperationController controller = new OperationController();
-            controller.Messages = new Dictionary<string, string> { { "Download", "downloading" }, { "Failure", "failed" }, { "Complete", "done" } };
-            controller.ProgressChanged += (s, e) => { lock (progress) progress.Add(e.UserState as string); };
-            controller.StatusChanged += (s, e) =>
-            {
-                last = (EventType)e.EventType;
-                if (last != EventType.DownloadStart) done.Set();
-            };
-            if (debug != null)
-            {
-                controller.SynchronizingObject = debug;
-                controller.ActionExecution += debug.ActionExecution;
-            }
-            controller.BeginDownload(server, folder);
-            for (int wait = 0; !done.WaitOne(50); wait += 50)
-            {
-                Assert.True(wait < 90000, "no end of download");
-                Application.DoEvents();
-            }
-            return last;
-        }
-
         [Fact]
         public void DownloadBringsTheControllersDefFilesIntoAnEmptiedFolder()
         {
-            string folder = NewFolder();
+            string folder = Transfer.NewFolder();
             File.WriteAllText(Path.Combine(folder, "STALE.DEF"), "old");
             List<string> progress = new List<string>();
 
-            Assert.Equal(EventType.DownloadSuccess, Download("127.0.0.1", folder, progress));
+            Assert.Equal(EventType.DownloadSuccess, Transfer.Run(SystemTypes.ThermoSightCenter, false, "127.0.0.1", folder, progress));
 
             string[] names = Directory.GetFiles(folder).Select(Path.GetFileName).ToArray();
             Assert.Contains("FLOOR_NAME.DEF", names);
@@ -79,7 +41,7 @@ namespace Midarel.SCS.Tests
             using (DebugWindow debug = new DebugWindow())
             {
                 Assert.NotEqual(System.IntPtr.Zero, debug.Handle);
-                Assert.Equal(EventType.DownloadSuccess, Download("127.0.0.1", NewFolder(), new List<string>(), debug));
+                Assert.Equal(EventType.DownloadSuccess, Transfer.Run(SystemTypes.ThermoSightCenter, false, "127.0.0.1", Transfer.NewFolder(), null, debug));
 
                 string log = debug.Controls.Find("DebugTextBox", true)[0].Text;
                 Assert.Contains("Address=127.0.0.1 Service=Ftp Request=login", log);
@@ -91,13 +53,13 @@ namespace Midarel.SCS.Tests
         [Fact]
         public void DownloadFailsWhenNothingListensAtTheAddress()
         {
-            Assert.Equal(EventType.DownloadFailure, Download("127.0.0.2", NewFolder(), new List<string>()));
+            Assert.Equal(EventType.DownloadFailure, Transfer.Run(SystemTypes.ThermoSightCenter, false, "127.0.0.2", Transfer.NewFolder()));
         }
 
         [Fact]
         public void MappingTakesTheTemplatesDefFilesOnly()
         {
-            string folder = NewFolder();
+            string folder = Transfer.NewFolder();
             ManufactureManager manager = new ManufactureManager { WorkDirectory = folder };
             manager.Load("DEF");
             manager.Move(new[] { new FtpFile(new MemoryStream(new byte[] { 0x31 }), "/tsc/FLOOR_NAME.DEF"), new FtpFile(new MemoryStream(), "/tsc/notes.txt") });
@@ -109,7 +71,7 @@ namespace Midarel.SCS.Tests
         [Fact]
         public void UploadTakesTheMappedFilesInMappingOrder()
         {
-            string folder = NewFolder();
+            string folder = Transfer.NewFolder();
             foreach (string name in new[] { "FLOOR_NAME.DEF", "HISTORY.TXT", "MAP.DEF", "Information.xml" })
             {
                 File.WriteAllText(Path.Combine(folder, name), "1");
@@ -118,6 +80,62 @@ namespace Midarel.SCS.Tests
             manager.Load("DEF");
 
             Assert.Equal(new[] { "MAP.DEF", "FLOOR_NAME.DEF" }, manager.Upload("/tsc").Select(x => x.Name).ToArray());
+        }
+    }
+
+    /// <summary>The transfers of the tests, run as the download and upload dialogs run them.</summary>
+    internal static class Transfer
+    {
+        internal static string NewFolder()
+        {
+            return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
+        }
+
+        /// <summary>The server of the system's model 1 at address, as DownloadDialog's Execute fills it.</summary>
+        internal static ServerEntity Server(SystemTypes system, string address)
+        {
+            CorrespondenceModel model = new CorrespondenceModelManager().Read().GetCorrespondenceModel(system, 1);
+            ServerEntity server = new ServerEntity { SystemType = system, ServerType = model.TargetServerType, Address = address, Operation = (int)Operation.Download };
+            server.SetParameter("SystemDefault", model);
+            return server;
+        }
+
+        /// <summary>
+        /// Downloads (or uploads) the files of the system's model 1 between address and folder through OperationController
+        /// and gives the last status event; the progress messages go to progress, and with a debug window the actions go
+        /// to it through its message loop as in secret mode.
+        /// </summary>
+        internal static EventType Run(SystemTypes system, bool upload, string address, string folder, List<string> progress = null, DebugWindow debug = null)
+        {
+            EventType last = EventType.DownloadStart;
+            ManualResetEvent done = new ManualResetEvent(false);
+            OperationController controller = new OperationController();
+            controller.Messages = new Dictionary<string, string> { { "Download", "downloading" }, { "Upload", "uploading" }, { "Failure", "failed" }, { "Complete", "done" } };
+            controller.ProgressChanged += (s, e) => { if (progress != null) lock (progress) progress.Add(e.UserState as string); };
+            controller.StatusChanged += (s, e) =>
+            {
+                last = (EventType)e.EventType;
+                if (last != EventType.DownloadStart && last != EventType.UploadStart) done.Set();
+            };
+            if (debug != null)
+            {
+                controller.SynchronizingObject = debug;
+                controller.ActionExecution += debug.ActionExecution;
+            }
+            if (upload)
+            {
+                controller.BeginUpload(Server(system, address), folder);
+            }
+            else
+            {
+                controller.BeginDownload(Server(system, address), folder);
+            }
+            for (int wait = 0; !done.WaitOne(50); wait += 50)
+            {
+                Assert.True(wait < 90000, "no end of the transfer");
+                Application.DoEvents();
+            }
+            return last;
         }
     }
 }

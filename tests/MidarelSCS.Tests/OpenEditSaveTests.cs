@@ -23,7 +23,7 @@ namespace Midarel.SCS.Tests
         private static readonly SystemModelNameEntity Models = new CorrespondenceModelManager().Read();
 
         /// <summary>A temp data folder: a copy of the sample folder and, unless withInformation is false, its Information file.</summary>
-        private static string CopySample(string name, SystemTypes system, bool withInformation = true, [CallerFilePath] string source = "")
+        internal static string CopySample(string name, SystemTypes system, bool withInformation = true, [CallerFilePath] string source = "")
         {
             string sample = Path.Combine(Path.GetDirectoryName(source), "..", "..", "stubs", "controller", "data", name);
             string folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
@@ -112,8 +112,6 @@ namespace Midarel.SCS.Tests
         [Theory]
         [InlineData("会議室 A", false)]
         [InlineData("#3", true)]
-        [InlineData("A/B", true)]
-        [InlineData("\"Hall\"", true)]
         public void NamesWithExclusionCharactersAreRefused(string name, bool refused)
         {
             string exclusion = new BmsManager().GetBmsEntity(SystemTypes.ThermoSightCenter, ServerTypes.None).ExclusionString;

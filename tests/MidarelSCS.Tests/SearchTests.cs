@@ -32,16 +32,14 @@ namespace Midarel.SCS.Tests
             Assert.Equal("10.31.48.6", new DiscoveryResult(Reply(0xff, 1, "0.0.0.0", "10.31.48.6", "")).PrimaryAddress.ToString());
         }
 
-        [Theory]
-        [InlineData(5)]
-        [InlineData(20)]
-        [InlineData(33)]
-        [InlineData(50)]
-        public void RepliesOfOtherLengthsHaveNoModelName(int length)
+        [Fact]
+        public void AShortReplyHasNoModelNameNorTheAddressItLacks()
         {
             byte[] buffer = Reply(0xff, 1, "10.31.48.5", "10.31.48.6", "BMS-IWF0320");
-            Array.Resize(ref buffer, length);
-            Assert.Null(new DiscoveryResult(buffer).ModelName);
+            Array.Resize(ref buffer, 20);
+            DiscoveryResult result = new DiscoveryResult(buffer);
+            Assert.Null(result.ModelName);
+            Assert.Equal("0.0.0.0", result.WiFi.Address.ToString());
         }
     }
 

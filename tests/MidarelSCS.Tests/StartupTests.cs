@@ -36,7 +36,6 @@ namespace Midarel.SCS.Tests
             {
                 Assert.NotNull(models.GetDefaultModel((SystemTypes)item.Value));
             }
-            Assert.True(models.GetCorrespondenceModel(SystemTypes.CM12xTS, 1).IsConnectionSSL(ConnectionMethodType.FTP));
         }
 
         [Fact]

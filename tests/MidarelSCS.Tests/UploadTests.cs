@@ -3,11 +3,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Text;
-using System.Threading;
-using System.Windows.Forms;
-using Midarel.Controller;
 using Midarel.Entity;
-using Midarel.SCS.Controller;
 using Midarel.SCS.Entity;
 using Midarel.SCS.Extensions;
 using Midarel.SCS.Manager;
@@ -24,45 +20,15 @@ namespace Midarel.SCS.Tests
     {
         private static readonly CorrespondenceModel Model = new CorrespondenceModelManager().Read().GetCorrespondenceModel(SystemTypes.GM, 1);
 
-        /// <summary>Runs the download (or upload) of the GM model between address and folder; gives the last status event.</summary>
-        private static EventType Run(bool upload, string address, string folder)
-        {
-            ServerEntity server = new ServerEntity { SystemType = SystemTypes.GM, ServerType = Model.TargetServerType, Address = address, Operation = (int)Operation.Download };
-            server.SetParameter("SystemDefault", Model);
-            EventType last = EventType.DownloadStart;
-            ManualResetEvent done = new ManualResetEvent(false);
-            OperationController controller = new OperationController();
-            controller.Messages = new Dictionary<string, string> { { "Upload", "uploading" }, { "Complete", "done" } };
-            controller.StatusChanged += (s, e) =>
-            {
-                last = (EventType)e.EventType;
-                if (last != EventType.DownloadStart && last != EventType.UploadStart) done.Set();
-            };
-            if (upload)
-            {
-                controller.BeginUpload(server, folder);
-            }
-            else
-            {
-                controller.BeginDownload(server, folder);
-            }
-            for (int wait = 0; !done.WaitOne(50); wait += 50)
-            {
-                Assert.True(wait < 90000, "no end of the transfer");
-                Application.DoEvents();
-            }
-            return last;
-        }
-
         [Fact]
         public void UploadPutsTheCheckedNamesToTheController()
         {
-            string folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
+            string folder = Transfer.NewFolder();
             string remote = Path.Combine(Environment.GetEnvironmentVariable("CONTROLLER_RUN") ?? "/tmp/midarel-controller", "root", "gm");
             Dictionary<string, byte[]> before = Directory.GetFiles(remote).ToDictionary(x => x, File.ReadAllBytes);
             try
             {
-                Assert.Equal(EventType.DownloadSuccess, Run(false, "127.0.0.1", folder));
+                Assert.Equal(EventType.DownloadSuccess, Transfer.Run(SystemTypes.GM, false, "127.0.0.1", folder));
 
                 // The controller's names, then two units renamed in the folder, of which only the first stays checked.
                 DefineManager manager = new DefineManager();
@@ -75,7 +41,7 @@ namespace Midarel.SCS.Tests
                 indoors[1].IsUpdate = false;
                 manager.WriteForWifiControl(folder, settings, indoors);
 
-                Assert.Equal(EventType.UploadSuccess, Run(true, "127.0.0.1", folder));
+                Assert.Equal(EventType.UploadSuccess, Transfer.Run(SystemTypes.GM, true, "127.0.0.1", folder));
 
                 string uploaded = File.ReadAllText(Path.Combine(remote, "AC_NAME.DEF"), Encoding.UTF8);
                 Assert.Contains("1,Shop-A", uploaded);
@@ -94,10 +60,10 @@ namespace Midarel.SCS.Tests
         [Fact]
         public void UploadFailsWhenNothingListensAtTheAddress()
         {
-            string folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
+            string folder = Transfer.NewFolder();
             File.WriteAllText(Path.Combine(folder, "AC_NAME.DEF"), "1,Shop\r\n");
 
-            Assert.Equal(EventType.UploadFailure, Run(true, "127.0.0.2", folder));
+            Assert.Equal(EventType.UploadFailure, Transfer.Run(SystemTypes.GM, true, "127.0.0.2", folder));
         }
     }
 }

@@ -103,18 +103,6 @@ Namespace Controller
         End Sub
 
         ''' <summary>
-        ''' StatusChanged イベントを発生させます; through SynchronizingObject.BeginInvoke when it is set.
-        ''' </summary>
-        Protected Sub OnStatusChanged(ByVal eventType As Integer, ByVal device As INetDevice, ByVal exception As Exception)
-            Dim e As New StatusChangedEventArgs(eventType, device, exception)
-            If Me._synchronizingObject IsNot Nothing AndAlso StatusChangedEvent IsNot Nothing Then
-                Me._synchronizingObject.BeginInvoke(StatusChangedEvent, New Object() {Me, e})
-            Else
-                RaiseEvent StatusChanged(Me, e)
-            End If
-        End Sub
-
-        ''' <summary>
         ''' ProcessStateChanged イベントを発生させます; through SynchronizingObject.BeginInvoke when it is set.
         ''' </summary>
         ''' <param name="state">処理状態</param>

@@ -285,10 +285,10 @@ Namespace Entity
         <XmlIgnore()> _
         Public ReadOnly Property Encoding() As System.Text.Encoding
             Get
-                ' This value is worked out from Charset on every call and is never stored.
-                ' XmlIgnore keeps it out of the XML, so only the Charset name is saved. An unknown
+                ' This value is worked out from SystemCharset on every call and is never stored.
+                ' XmlIgnore keeps it out of the XML, so only the SystemCharset name is saved. An unknown
                 ' name makes GetEncoding throw ArgumentException, and Nothing makes it throw
-                ' ArgumentNullException, so a bad Charset only shows up when this property is
+                ' ArgumentNullException, so a bad SystemCharset only shows up when this property is
                 ' read.
                 Return System.Text.Encoding.GetEncoding(Me.SystemCharset)
             End Get

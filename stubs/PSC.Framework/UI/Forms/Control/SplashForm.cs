@@ -114,16 +114,8 @@ namespace PSC.Framework.UI.Forms.Control
             _splash = null;
         }
 
-        /// <summary>Loads the culture texts; by default the application culture (appSetting "Culture").</summary>
-        protected virtual void LoadResource()
-        {
-            CultureEntity culture = CultureEntity.Current;
-            ControlManager.Resource = culture.ControlResource;
-            ControlManager.Load();
-            StatusStripManager.Resource = culture.StatusBarResource;
-            StatusStripManager.Load();
-            MessageManager.Resource = culture.MessageResource;
-        }
+        /// <summary>Loads the culture texts; the program's splash window overrides it.</summary>
+        protected virtual void LoadResource() { }
 
         protected override void OnLoad(EventArgs e)
         {

@@ -151,6 +151,9 @@ namespace PSC.Framework.UI.Forms.Control
         {
             TextBox field = (TextBox)sender;
             int index = Array.IndexOf(_fields, field);
+            // Mono's TextBox puts the caret one past the text on a click at the exact right edge of the text; its own
+            // Backspace there throws. The caret goes back to the end before the key is handled.
+            if (field.SelectionStart > field.TextLength) field.Select(field.TextLength, 0);
             if (e.KeyCode == Keys.Back && field.SelectionStart == 0 && field.SelectionLength == 0
                 || e.KeyCode == Keys.Left && field.SelectionStart == 0)
             {

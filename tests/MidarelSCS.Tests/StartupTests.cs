@@ -41,7 +41,7 @@ namespace Midarel.SCS.Tests
         [Fact]
         public void CultureFilesHoldEveryMessageTheProgramShows()
         {
-            foreach (string name in new[] { "ja", "en" })
+            foreach (string name in new[] { "ja", "en", "fr", "it", "de", "es", "zh", "hr", "cs", "nl", "el", "pp", "ru", "tr", "pl", "kr" })
             {
                 CultureEntity culture = new XmlFileSerializer<CultureEntity>().Deserialize(Path.Combine(AppUtils.GetAppPath(), "config/" + name + "/culture.xml"));
                 Assert.Equal(name, culture.Name);

@@ -102,13 +102,14 @@ namespace Midarel.SCS
                 System.Net.NetworkInformation.Ping pingSender = new System.Net.NetworkInformation.Ping();
 
                 PingReply reply = pingSender.Send(arg);
+                pingSender.Dispose();
 
                 if (reply.Status == IPStatus.Success)
                 {
                     sb.AppendLine(
                         string.Format(
                         this.MessageManager.GetMessage((int)MessageID.SuccessPingResult),
-                        reply.Address, reply.RoundtripTime, reply.Options.Ttl));
+                        reply.Address, reply.RoundtripTime, reply.Options?.Ttl));
                     successCount++;
 
                     System.Threading.Thread.Sleep(500);

@@ -218,7 +218,6 @@ namespace Midarel.SCS
                             this.SaveFile(this.Parameter.SelectedPath);
                             break;
                         case DialogResult.No:
-                            this.IsSave = true;
                             break;
                         case DialogResult.Cancel:
                             return;
@@ -587,7 +586,7 @@ namespace Midarel.SCS
                 //表示名称で処理
                 if (index == NameEditGridsColumns.AfterName)
                 {
-                    int textByteCount = System.Text.Encoding.UTF8.GetByteCount(e.Cell.Text);
+                    int textByteCount = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(e.Cell.Text);
                     if (e.Cell.Column.MaxLength < textByteCount)
                     {
                         int cellLength = e.Cell.SelStart;
@@ -1041,6 +1040,11 @@ namespace Midarel.SCS
             _information = infoManager.Read(file);
             _information.SavePath = directory;
             infoManager.Write(file, _information);
+            if (_information.SystemModelNo == 0)
+            {
+                _information.SystemModelNo = this.Parameter.SystemModelNameEntity.GetDefaultModel(_information.SystemType).No;
+                _information.SystemModelName = this.Parameter.SystemModelNameEntity.GetDefaultModel(_information.SystemType).ModelName;
+            }
 
             // Information.defの設定HEXから取得したSystemModelにバージョン名を付けること。
             var version = new Midarel.SCS.Entity.OutputVersionEntity();

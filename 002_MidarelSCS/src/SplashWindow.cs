@@ -41,6 +41,10 @@ namespace Midarel.SCS
                 {
                     components.Dispose();
                 }
+                if (disposing && this.BackgroundImage != null)
+                {
+                    this.BackgroundImage.Dispose();
+                }
             }
             finally
             {

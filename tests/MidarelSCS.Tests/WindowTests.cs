@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
+using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Threading;
@@ -9,6 +10,7 @@ using Infragistics.Win.UltraWinGrid;
 using Midarel.SCS.Entity;
 using Midarel.SCS.Manager;
 using Midarel.SCS.UI.Forms.Control;
+using PSC.Framework.Util;
 using Xunit;
 
 namespace Midarel.SCS.Tests
@@ -24,13 +26,17 @@ namespace Midarel.SCS.Tests
             return (T)owner.GetType().GetField(name, BindingFlags.Instance | BindingFlags.NonPublic).GetValue(owner);
         }
 
-        /// <summary>The main window as Startup shows it, with the sample folder tsc loaded by its LoadFile.</summary>
-        private static MainWindow Open()
+        private static void Invoke(MainWindow window, string method, string folder)
+        {
+            typeof(MainWindow).GetMethod(method, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(window, new object[] { folder });
+        }
+
+        /// <summary>The main window as Startup shows it, with the folder (else a copy of the sample tsc) loaded by its LoadFile.</summary>
+        private static MainWindow Open(string folder = null)
         {
             MainWindow window = new MainWindow { Parameter = new Parameter { SystemModelNameEntity = new CorrespondenceModelManager().Read() } };
             window.Show();
-            typeof(MainWindow).GetMethod("LoadFile", BindingFlags.Instance | BindingFlags.NonPublic)
-                .Invoke(window, new object[] { OpenEditSaveTests.CopySample("tsc", SystemTypes.ThermoSightCenter) });
+            Invoke(window, "LoadFile", folder ?? OpenEditSaveTests.CopySample("tsc", SystemTypes.ThermoSightCenter));
             return window;
         }
 
@@ -52,10 +58,13 @@ namespace Midarel.SCS.Tests
                 TreeNode floor = Field<TreeView>(window, "ZoneTreeView").Nodes.Find("F1", true)[0];
                 Assert.True(grid.PerformAction(UltraGridAction.EnterEditMode, false, false));
 
-                // Beyond 100 bytes the text goes back to what it was while typing; a blank name is dropped.
+                // Beyond 100 bytes, a full-width character counting 2, the text goes back to what it was while typing; a
+                // blank name is dropped.
                 Type(cell, "ロビー");
-                cell.SelText = new string('階', 31);
-                Assert.Equal("ロビー", cell.Text);
+                cell.SelText = new string('階', 47);
+                Assert.Equal(50, cell.Text.Length);
+                cell.SelText = "階";
+                Assert.Equal("ロビー" + new string('階', 47), cell.Text);
                 Type(cell, "　");
                 Assert.True(grid.PerformAction(UltraGridAction.ExitEditMode, false, false));
                 Assert.Equal("", cell.Text);
@@ -70,6 +79,19 @@ namespace Midarel.SCS.Tests
                 Type(cell, "ロビー");
                 Assert.True(grid.PerformAction(UltraGridAction.ExitEditMode, false, false));
                 Assert.Equal(new object[] { "ロビー", Color.Red, false }, new object[] { floor.Text, floor.ForeColor, window.IsSave });
+            }
+        }
+
+        [Fact]
+        public void SaveOfAFolderWithModelZeroKeepsItsDefaultModel()
+        {
+            string folder = OpenEditSaveTests.CopySample("tsc", SystemTypes.ThermoSightCenter, false);
+            new InformationManager().Write(Path.Combine(folder, AppUtils.GetAppSetting("Information")), new InformationEntity { SystemType = SystemTypes.ThermoSightCenter });
+            using (MainWindow window = Open(folder))
+            {
+                CorrespondenceModel model = window.GetTargetModel;
+                Invoke(window, "SaveFile", folder);
+                Assert.Same(model, window.GetTargetModel);
             }
         }
 

@@ -57,7 +57,7 @@ Namespace Entity
 
 
     ' 信号ロジック
-    <DefaultValue(SignalLogics.None), XmlAttribute()> _
+    <DefaultValue(SignalLogics.Negative), XmlAttribute()> _
    Public Property GeneralSignal() As SignalLogics
       Get
         Return _GeneralSignal

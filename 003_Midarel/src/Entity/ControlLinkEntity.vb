@@ -88,10 +88,10 @@ Namespace Entity
         ''' </summary>
         Private _IPAddress As String
         ''' <summary>
-        ''' The constructor sets String.Empty, which differs from "....". An empty IPAddress is
-        ''' therefore still written, and only the exact value "...." is left out.
+        ''' Matches the constructor's String.Empty, so an empty IPAddress is left out of the XML
+        ''' and any other value, the blank placeholder "...." included, is written.
         ''' </summary>
-        <System.ComponentModel.DefaultValue("....")> _
+        <System.ComponentModel.DefaultValue("")> _
         Public Property IPAddress() As String
             Get
                 Return _IPAddress

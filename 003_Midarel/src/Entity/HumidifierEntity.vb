@@ -165,7 +165,7 @@ Namespace Entity
                 Me.Name.Equals(other.Name) And
                 Me.Image.Equals(other.Image) And
                 Me.Metafile.Equals(other.Metafile) And
-                Me.CapacityRank.Equals(other.CapacityRank)
+                Me.CapacityRank.SequenceEqual(other.CapacityRank)
         End Function
 
         Public Overrides Function GetHashCode() As Integer
@@ -174,7 +174,7 @@ Namespace Entity
                 Me.Name.GetHashCode() And
                 Me.Image.GetHashCode() And
                 Me.Metafile.GetHashCode() And
-                Me.CapacityRank.GetHashCode()
+                Me.CapacityRank.Count.GetHashCode()
         End Function
 
         Public Shared Operator =(ByVal x As HumidifierEntity, ByVal y As HumidifierEntity) As Boolean

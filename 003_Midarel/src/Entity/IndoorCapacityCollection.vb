@@ -511,7 +511,7 @@ Namespace Entity
 
             Return (Me.No.Equals(other.No) And Me.UnitType.Equals(other.UnitType) And _
                     Me.Name.Equals(other.Name) And Me.OutdoorNo.Equals(other.OutdoorNo) And _
-                    Me.CombinedModel.Equals(other.CombinedModel) And _
+                    Me.CombinedModel.SequenceEqual(other.CombinedModel) And _
                     Me.CapacityRank.Equals(other.CapacityRank) And _
                     Me.HorsePower.Equals(other.HorsePower) And _
                     Me.PowerConsumption.Equals(other.PowerConsumption) And _
@@ -523,7 +523,7 @@ Namespace Entity
                     Me.HeatingCapacity.Equals(other.HeatingCapacity) And _
                     Me.AirFlowVolume.Equals(other.AirFlowVolume) And _
                     Me.Image.Equals(other.Image) And Me.Metafile.Equals(other.Metafile) And _
-                    Me.OperationMode.Equals(other.OperationMode) And _
+                    Me.OperationMode.SequenceEqual(other.OperationMode) And _
                     Me.MaxTemperature.Equals(other.MaxTemperature) And _
                     Me.MinTemperature.Equals(other.MinTemperature) And _
                     Me.CustomType.Equals(other.CustomType) And _
@@ -540,11 +540,11 @@ Namespace Entity
         ''' </summary>
         Public Overrides Function GetHashCode() As Integer
             Return (Me.No.GetHashCode Xor Me.UnitType.GetHashCode Xor Me.Name.GetHashCode Xor Me.OutdoorNo.GetHashCode Xor _
-                   Me.CombinedModel.GetHashCode Xor Me.CapacityRank.GetHashCode Xor _
+                   Me.CombinedModel.Count.GetHashCode Xor Me.CapacityRank.GetHashCode Xor _
                    Me.HorsePower.GetHashCode Xor Me.PowerConsumption.GetHashCode Xor Me.FanMotorCapacity.GetHashCode Xor _
                     Me.HeaterCapacity.GetHashCode Xor Me.HeaterPowerConsumption.GetHashCode Xor _
                    Me.CoolingCapacity.GetHashCode Xor Me.SensibleCapacity.GetHashCode Xor Me.HeatingCapacity.GetHashCode Xor Me.AirFlowVolume.GetHashCode Xor _
-                   Me.Image.GetHashCode Xor Me.Metafile.GetHashCode Xor Me.OperationMode.GetHashCode Xor Me.MaxTemperature.GetHashCode Xor _
+                   Me.Image.GetHashCode Xor Me.Metafile.GetHashCode Xor Me.OperationMode.Count.GetHashCode Xor Me.MaxTemperature.GetHashCode Xor _
                    Me.MinTemperature.GetHashCode Xor Me.CustomType.GetHashCode Xor Me.CustomCombination.GetHashCode Xor Me.MinimumCircuit.GetHashCode Xor Me.RunningCurrent.GetHashCode Xor _
                    Me.OvercurrentProtection.GetHashCode Xor Me.RefrigerantCompensation.GetHashCode Xor Me.IsConnectableToPmv.GetHashCode)
         End Function

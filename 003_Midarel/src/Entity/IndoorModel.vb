@@ -246,7 +246,7 @@ Namespace Entity
 
             Return (Me.No.Equals(other.No) And Me.Name.Equals(other.Name) And Me.ShortName.Equals(other.ShortName) And Me.Options.Equals(other.Options) And _
                     Me.Image.Equals(other.Image) And Me.Metafile.Equals(other.Metafile) And _
-                    Me.Capacity.Equals(other.Capacity) And Me.Remote.Equals(other.Remote) And Me.Humidifiers.Equals(other.Humidifiers))
+                    Me.Capacity.SequenceEqual(other.Capacity) And Me.Remote.SequenceEqual(other.Remote) And Me.Humidifiers.SequenceEqual(other.Humidifiers))
         End Function
 
         ''' <summary>
@@ -255,7 +255,7 @@ Namespace Entity
         Public Overrides Function GetHashCode() As Integer
             Return (Me.No.GetHashCode Xor Me.Name.GetHashCode Xor Me.ShortName.GetHashCode Xor Me.Options.GetHashCode Xor _
                     Me.Image.GetHashCode Xor Me.Metafile.GetHashCode Xor _
-                    Me.Capacity.GetHashCode Xor Me.Remote.GetHashCode Xor Me.Humidifiers.GetHashCode)
+                    Me.Capacity.Count.GetHashCode Xor Me.Remote.Count.GetHashCode Xor Me.Humidifiers.Count.GetHashCode)
         End Function
 
         Public Shared Operator =(ByVal x As IndoorModel, ByVal y As IndoorModel) As Boolean

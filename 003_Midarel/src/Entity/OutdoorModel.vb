@@ -517,7 +517,7 @@ Namespace Entity
             Me.CoolingCapacity.Equals(other.CoolingCapacity) And _
             Me.HeatingCapacity.Equals(other.HeatingCapacity) And _
             Me.MaxConnection.Equals(other.MaxConnection) And _
-            Me.CombinedModel.Equals(other.CombinedModel) And _
+            Me.CombinedModel.SequenceEqual(other.CombinedModel) And _
             Me.Heater1.Equals(other.Heater1) And _
             Me.Heater2.Equals(other.Heater2) And _
             Me.Heater3.Equals(other.Heater3) And _
@@ -549,7 +549,7 @@ Namespace Entity
             Me.CoolingCapacity.GetHashCode Xor _
             Me.HeatingCapacity.GetHashCode Xor _
             Me.MaxConnection.GetHashCode Xor _
-            Me.CombinedModel.GetHashCode Xor _
+            Me.CombinedModel.Count.GetHashCode Xor _
             Me.Heater1.GetHashCode Xor _
             Me.Heater2.GetHashCode Xor _
             Me.Heater3.GetHashCode Xor _
@@ -733,7 +733,7 @@ Namespace Entity
             Me.Name.Equals(other.Name) And _
             Me.Image.Equals(other.Image) And _
             Me.Metafile.Equals(other.Metafile) And _
-            Me.Capacity.Equals(other.Capacity)
+            Me.Capacity.SequenceEqual(other.Capacity)
             Return b
         End Function
 
@@ -745,7 +745,7 @@ Namespace Entity
             Me.Name.GetHashCode Xor _
             Me.Image.GetHashCode Xor _
             Me.Metafile.GetHashCode Xor _
-            Me.Capacity.GetHashCode
+            Me.Capacity.Count.GetHashCode
         End Function
 
         ''' <summary>

@@ -347,7 +347,7 @@ Public Class OutdoorSetting
 	End Property
 	
     ''' <summary>屋外機分岐数設定</summary>
-    <DefaultValue(1)>
+    <DefaultValue(0)>
     Public Property Branch As Integer
         Get
             Return Me._branch
@@ -799,11 +799,13 @@ Public Class OutdoorSetting
 		Me._connectedIndoor.Clear()
 		Me._connectedIndoor.AddRange(source.ConnectedIndoor)
 		Me._gasPipe.Clear()
-		' Gas and liquid pipe entries are added from clones of the source collections, not from
-		' the source collections themselves.
+		' Gas, liquid and discharge pipe entries are added from clones of the source collections,
+		' not from the source collections themselves.
 		Me._gasPipe.AddRange(source.GasPipe.Clone())
 		Me._liquidPipe.Clear()
 		Me._liquidPipe.AddRange(source.LiquidPipe.Clone())
+		Me._dischargePipe.Clear()
+		Me._dischargePipe.AddRange(source.DischargePipe.Clone())
 		Me.ElectricCurrent.CopyFrom(source.ElectricCurrent)
 	End Sub
 	

@@ -168,6 +168,7 @@ Public Class OutdoorSettingCollection
 					ChildOutdoor.No = Outdoor.No + Index
 					ChildOutdoor.ParentID = Outdoor.No
 					ChildOutdoor.ModelNo = Index + 1
+					ChildOutdoor.ModelName = Capcity.CombinedModel(Index)
 					list.Add(ChildOutdoor)
 				Next
 			End If

@@ -151,8 +151,8 @@ Namespace Entity
             Return Me.No.Equals(other.No) And _
                     Me.Name.Equals(other.Name) And _
                     Me.Wireless.Equals(other.Wireless) And _
-                    Me.Images.Equals(other.Images) And _
-                    Me.Metafiles.Equals(other.Metafiles) And _
+                    Me.Images.SequenceEqual(other.Images) And _
+                    Me.Metafiles.SequenceEqual(other.Metafiles) And _
                     Me.Priority.Equals(other.Priority)
         End Function
 
@@ -163,8 +163,8 @@ Namespace Entity
             Return Me.No.GetHashCode Xor _
                     Me.Name.GetHashCode Xor _
                     Me.Wireless.GetHashCode Xor _
-                    Me.Images.GetHashCode Xor _
-                    Me.Metafiles.GetHashCode Xor _
+                    Me.Images.Count.GetHashCode Xor _
+                    Me.Metafiles.Count.GetHashCode Xor _
                     Me.Priority.GetHashCode
         End Function
 

@@ -46,7 +46,7 @@ Namespace Entity
 			End If
 		End Sub
 
-		Public Overloads Function ToString() As String
+		Public Overrides Function ToString() As String
 			' Always uses a colon. Example: Hour 8, Minute 5 gives "08:05".
 			Return String.Format("{0:D2}:{1:D2}", Me.Hour, Me.Minute)
 		End Function

@@ -533,9 +533,12 @@ Namespace Entity
                         ' TimeSpan.Days truncates, so only a gap of 24 hours or more shifts t back
                         ' a day. This lets a time before midnight fall into a window that wraps
                         ' midnight: "23:55" is 24h05m after a begin of yesterday 23:50, so it is
-                        ' tested as yesterday 23:55.
+                        ' tested as yesterday 23:55. A time before begin is tested as tomorrow's,
+                        ' for an end that reaches past midnight: "00:05" against 23:50 to 00:10.
                         If t.Subtract(begin).Days > 0 Then
                             t = t.AddDays(-1)
+                        ElseIf t < begin Then
+                            t = t.AddDays(1)
                         End If
 
                         If begin <= t AndAlso t <= [end] Then Return True
@@ -670,6 +673,8 @@ Namespace Entity
 
                         If t.Subtract(begin).Days > 0 Then
                             t = t.AddDays(-1)
+                        ElseIf t < begin Then
+                            t = t.AddDays(1)
                         End If
 
                         If begin <= t AndAlso t <= [end] Then

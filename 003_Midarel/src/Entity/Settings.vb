@@ -981,19 +981,26 @@ Public Class Settings
             .ServerType = Me.ServerType
             .SystemModelNo = Me.SystemModelNo
             .Outline = Me._outline
+            .CountryType = Me._countryType
             .Frequency = Me._frequency
             .Customer = Me._customer
             .SystemSetting = Me._systemSetting.Clone()
             .OptionSetting = Me._optionSetting.Clone()
+            .ControllerBuildInSetting = Me._controllerBuildInSetting.Clone()
             ' The collection properties are read-only, so the copy fills the new instance's empty
             ' collections with AddRange.
             .ServerSettings.AddRange(Me._serverSettings.Clone())
             .OutdoorSettings.AddRange(Me._outdoorSettings.Clone())
+            .IOKitSettings.AddRange(Me._ioKitSettings.Clone())
             ' Assigning through the property makes the clone's IndoorSettings wrap the cloned zone
             ' tree rather than the source's.
             .ZoneSetting = CType(Me._zoneSetting.Clone(), ZoneComposite)
             .LevelSetting = Me._levelSetting.Clone()
             .DemandCollection = Me._demandCollection.Clone()
+            .ZoneNameSetting.FloorNames.AddRange(Me._zoneNameSetting.FloorNames.Select(Function(x) x.Clone()))
+            .ZoneNameSetting.TenantNames.AddRange(Me._zoneNameSetting.TenantNames.Select(Function(x) x.Clone()))
+            .ZoneNameSetting.AreaNames.AddRange(Me._zoneNameSetting.AreaNames.Select(Function(x) x.Clone()))
+            .ZoneNameSetting.MonthlyReportTenants.AddRange(Me._zoneNameSetting.MonthlyReportTenants.Select(Function(x) x.Clone()))
             .MailSetting = Me._mailSetting.Clone()
             .JointSettings.AddRange(Me._jointSettings.Clone())
             .FSUnitSettings.AddRange(Me._fsUnitSettings.Clone())

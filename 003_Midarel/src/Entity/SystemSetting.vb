@@ -801,23 +801,36 @@ Public Class SystemSetting
             .BuildingName = _buildingName
             .SystemName = _systemName
             .ControllerID = _controllerID
+            .ControllerNo = _controllerNo
             .IntegrationServer = _integrationServer
             .GatewayCount = _gatewayCount
             .LocalServerCount = _localServerCount
             .RemoteWatchServerCount = _remoteWatchServerCount
+            .ControllerBuiltInIO = _controllerBuiltInIO
+            .IOKitCount = _ioKitCount
             .IndoorUnitCount = _indoorUnitCount
             .DailyReport = _dailyReport
             .MonthlyReport = _monthlyReport
             .LinkageLockCentralizedControl = _linkageLockCentralizedControl
             .DateTimeFormat = _dateTimeFormat
             .FirstDayOfWeek = _firstDayOfWeek
+            .ScheduleOperationCentralizedControl = _scheduleOperationCentralizedControl
+            .ScheduleSettingUnit = _scheduleSettingUnit
             .EnergyMonitoring = _energyMonitoring
+            .PulseConstants = _pulseConstants
             .DivideType = _divideType
             .ReportByBill = _reportByBill
             .FilterSignView = _filterSignView
+            .WholeBuildingDisplayMode = _wholeBuildingDisplayMode
+            .NumberOfBlockDisplayButtons = _numberOfBlockDisplayButtons
+            .NumberOfTenantDisplayButtons = _numberOfTenantDisplayButtons
+            .NumberOfAreaDisplayButtons = _numberOfAreaDisplayButtons
+            .NumberOfRCGroupIndoorDisplayButtons = _numberOfRCGroupIndoorDisplayButtons
+            .BackLightSaveCount = _backLightSaveCount
             .CodeFileLanguage = _codeFileLanguage
             .TemperatureInterval = _temperatureInterval
             .TemperatureUnit = _temperatureUnit
+            .SignalLogic = _signalLogic
 
             ' These are read through the properties rather than the fields. The getters return the
             ' fields unchanged, so the result is the same.

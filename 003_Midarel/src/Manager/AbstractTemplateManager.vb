@@ -165,10 +165,10 @@ Namespace Manager
                 Case "select"
                     If (Not reverse) Then
                         If (Not String.IsNullOrEmpty(source)) Then
-                            ' With a list of "A","B", source "1" gives "B". Non-numeric or
-                            ' too-large indexes keep the source.
+                            ' With a list of "A","B", source "1" gives "B". Non-numeric,
+                            ' negative or too-large indexes keep the source.
                             If (Integer.TryParse(source, index)) Then
-                                If (index < subValue.Count) Then
+                                If (index >= 0 AndAlso index < subValue.Count) Then
                                     Return subValue(index)
                                 End If
                             End If

@@ -185,7 +185,7 @@ Namespace Manager
             Dim destinatePath As String = String.Format("{0}\{1}{2}", _workDirectory, System.IO.Path.GetFileNameWithoutExtension(path), template.Extension)
             ' Directory is indexed by the numeric value of the report type. A non-empty entry
             ' moves the file into that subfolder, e.g. "C:\work\sub\data.txt".
-            If (template.Directory.Count >= reportType) AndAlso (Not String.IsNullOrEmpty(template.Directory(reportType))) Then
+            If (template.Directory.Count > reportType) AndAlso (Not String.IsNullOrEmpty(template.Directory(reportType))) Then
                 destinatePath = String.Format("{0}\{1}\{2}", _workDirectory, template.Directory(reportType), System.IO.Path.GetFileName(destinatePath))
             End If
             ' StreamWriter does not create missing folders, so the target folder is created first.

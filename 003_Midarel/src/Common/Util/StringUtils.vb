@@ -62,9 +62,9 @@ Namespace Common.Util
             If PSC.Framework.Util.NumberUtils.IsNumeric(serial) = False Then
                 Return String.Empty
             End If
-            ' Padding back to the original length keeps leading zeros: "AB0042" gives "0042". A
-            ' run larger than Integer.MaxValue makes CInt throw OverflowException.
-            strserial = CStr(CInt(serial)).PadLeft(serial.Length, "0"c)
+            ' Padding back to the original length keeps leading zeros: "AB0042" gives "0042".
+            ' CDec holds runs of up to 28 digits, such as a date-based "20240101123045".
+            strserial = CStr(CDec(serial)).PadLeft(serial.Length, "0"c)
             Return strserial
         End Function
 
@@ -93,7 +93,7 @@ Namespace Common.Util
             Dim prefix As String = value.Substring(0, value.Length - old_serial.Length)
             ' PadLeft only pads and never truncates: "INV0099" + 1 gives "INV0100", while "A99" +
             ' 1 gives "A100".
-            Dim new_serial As String = CStr(CInt(old_serial) + add).PadLeft(old_serial.Length, "0"c)
+            Dim new_serial As String = CStr(CDec(old_serial) + add).PadLeft(old_serial.Length, "0"c)
             Return prefix + new_serial
         End Function
 

@@ -56,6 +56,62 @@ namespace Midarel.SCS.Tests
             Assert.Equal(EventType.DownloadFailure, Transfer.Run(SystemTypes.ThermoSightCenter, false, "127.0.0.2", Transfer.NewFolder()));
         }
 
+        /// <summary>
+        /// A telnet action with a command and no awaited response takes the device's reply and the script goes on; the
+        /// device is a listener here that logs in at "login:" and "Password:" and answers the command.
+        /// </summary>
+        [Fact]
+        public void TelnetCommandWithoutAwaitedResponseTakesTheReply()
+        {
+            System.Net.Sockets.TcpListener listener = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            listener.Start();
+            Thread device = new Thread(() =>
+            {
+                using (System.Net.Sockets.TcpClient client = listener.AcceptTcpClient())
+                {
+                    Stream stream = client.GetStream();
+                    foreach (string text in new[] { "login:", "Password:", "$", "show\r\nfan 1 on\r\n$" })
+                    {
+                        byte[] bytes = System.Text.Encoding.ASCII.GetBytes(text);
+                        stream.Write(bytes, 0, bytes.Length);
+                        for (int b = 0; b >= 0 && b != '\r'; b = stream.ReadByte()) { }
+                    }
+                }
+            }) { IsBackground = true };
+            device.Start();
+            PSC.Framework.Net.Scripts.ScriptEntity script = new PSC.Framework.Net.Scripts.ScriptEntity();
+            foreach (string request in new[] { "login midarel midarel $", "show", "logoff" })
+            {
+                script.ActionCollection.Add(new PSC.Framework.Net.Scripts.ActionEntity { Service = PSC.Framework.Net.Scripts.Service.Telnet, Request = request });
+            }
+            script.ActionCollection.Insert(1, new PSC.Framework.Net.Scripts.ActionEntity { Service = PSC.Framework.Net.Scripts.Service.Blank, Request = "telnet timeout 3000" });
+            script.ActionCollection[2].Identifier = "reply";
+            DeviceEntity entity = new DeviceEntity { SystemType = SystemTypes.ThermoSightCenter, ServerType = ServerTypes.None };
+            entity.ScriptCollection.Add(script);
+            Command command = new Command();
+            command.DeviceCollection.Add(entity);
+            ReplyInvoker invoker = new ReplyInvoker();
+            CommandManager manager = new CommandManager(invoker) { Messages = new Dictionary<string, string>() };
+            typeof(CommandManager).GetField("_command", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).SetValue(manager, command);
+
+            manager.Execute(0, Transfer.Server(SystemTypes.ThermoSightCenter, "127.0.0.1:" + ((System.Net.IPEndPoint)listener.LocalEndpoint).Port));
+
+            Assert.Contains("fan 1 on", invoker.Reply);
+            listener.Stop();
+        }
+
+        /// <summary>Keeps the response that a script step hands on.</summary>
+        private class ReplyInvoker : AbstractInvoker
+        {
+            internal string Reply;
+
+            [Midarel.Attribute.Invoke("reply")]
+            private void TakeReply(object[] args)
+            {
+                Reply = (string)args[1];
+            }
+        }
+
         [Fact]
         public void MappingTakesTheTemplatesDefFilesOnly()
         {

@@ -97,6 +97,43 @@ namespace Midarel.SCS.Tests
             Assert.Equal(new[] { "1F", "Roof" }, Names(reopened.ZoneNameSetting.AreaNames));
         }
 
+        /// <summary>A level file whose lines fill two columns (a template mapping Use and Name) gives one level a line.</summary>
+        [Fact]
+        public void LevelLinesWithTwoMappedColumnsGiveOneLevelEach()
+        {
+            string folder = Transfer.NewFolder();
+            string template = Path.Combine(folder, "Template.xml");
+            File.WriteAllText(template, "<TemplateCollection><Items><Template Name=\"Level\" FileName=\"GROUP_NAME.DEF\" LineComment=\"#\"><Items>"
+                + "<Format Area=\"Data\"><SubValue><Item>2</Item></SubValue></Format>"
+                + "<Format Area=\"Unit\" Key=\"0\" Type=\"boolean\"><Value>Use</Value></Format>"
+                + "<Format Area=\"Unit\" Key=\"1\" Type=\"string\"><Value>Name</Value></Format>"
+                + "</Items></Template></Items></TemplateCollection>");
+            File.WriteAllText(Path.Combine(folder, "GROUP_NAME.DEF"), "true,階\r\nfalse,テナント\r\n");
+            ZoneLevelManager manager = new ZoneLevelManager();
+            manager.Load(template);
+
+            List<LevelEntity> levels = manager.Read(folder);
+            Assert.Equal(new[] { "階", "テナント" }, levels.Select(x => x.Name).ToArray());
+            Assert.Equal(new[] { true, false }, levels.Select(x => x.Use).ToArray());
+        }
+
+        /// <summary>The history leaves out a name without an after-name, a null one too, and writes the renamed ones.</summary>
+        [Fact]
+        public void HistoryLeavesOutNamesWithoutAnAfterName()
+        {
+            string folder = CopySample("tsc", SystemTypes.ThermoSightCenter);
+            Settings settings = new DefineManager().Read(folder, Models.GetCorrespondenceModel(SystemTypes.ThermoSightCenter, 1));
+            settings.ZoneNameSetting.FloorNames[0].AfterName = "ロビー階";
+            settings.ZoneNameSetting.FloorNames[1].AfterName = null;
+            HistoryManager history = new HistoryManager { Information = new InformationEntity { SystemName = "TSC", BuildingName = "B", IPAddress = "127.0.0.1" } };
+            history.Load();
+
+            history.Write(folder, settings);
+
+            string[] floors = File.ReadAllLines(Path.Combine(folder, "HISTORY.TXT")).Where(x => x.StartsWith("F,")).ToArray();
+            Assert.Equal(new[] { "F,1,1F,ロビー階" }, floors);
+        }
+
         [Fact]
         public void EveryShippedModelHasABmsEntryThatRefusesTheSeparator()
         {

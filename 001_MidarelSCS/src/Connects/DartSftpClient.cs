@@ -407,15 +407,14 @@ namespace Midarel.SCS.Connects
             }
             else if (searchPattern.StartsWith("*", StringComparison.OrdinalIgnoreCase) == true)
             {
-                // Only a leading "*" is removed; the rest is used as a regex as it stands, so "."
-                // matches any character, "a*b" means zero or more a's, and an invalid pattern
-                // throws ArgumentException.
+                // Only a leading "*" is removed; in the rest every character stands for itself
+                // but "*" (any characters) and "?" (one character), so "a*.b" matches "ax.b".
                 searchPattern = searchPattern.Substring(1, searchPattern.Length - 1);
             }
 
             // The pattern has no anchors, so it matches anywhere in the name, whatever the value
             // of full.
-            Regex r = new Regex(searchPattern, RegexOptions.IgnoreCase | RegexOptions.Compiled);
+            Regex r = new Regex(Regex.Escape(searchPattern).Replace(@"\*", ".*").Replace(@"\?", "."), RegexOptions.IgnoreCase | RegexOptions.Compiled);
             StringBuilder listBuilder = new StringBuilder();
 
             foreach (var item in this._baseClient.List(path))
@@ -642,22 +641,28 @@ namespace Midarel.SCS.Connects
             // The download goes through a temporary file because Dart's Get writes to a path; the
             // data is then copied into the caller's stream.
             var localFileName = Path.GetTempFileName();
-            this._baseClient.Get(remoteFileName, localFileName, CopyMode.Overwrite);
-
-            byte[] b = new byte[1024];
-            using (FileStream transferStream = new FileStream(localFileName, FileMode.Open, FileAccess.Read))
+            try
             {
+                this._baseClient.Get(remoteFileName, localFileName, CopyMode.Overwrite);
 
-                // The loop ends on Position reaching Length, so the file must not change while it
-                // is copied.
-                while (transferStream.Position < transferStream.Length)
+                byte[] b = new byte[1024];
+                using (FileStream transferStream = new FileStream(localFileName, FileMode.Open, FileAccess.Read))
                 {
-                    int size = transferStream.Read(b, 0, b.Length);
-                    localStream.Write(b, 0, size);
+
+                    // The loop ends on Position reaching Length, so the file must not change while it
+                    // is copied.
+                    while (transferStream.Position < transferStream.Length)
+                    {
+                        int size = transferStream.Read(b, 0, b.Length);
+                        localStream.Write(b, 0, size);
+                    }
                 }
             }
-            //一時ファイル削除
-            System.IO.File.Delete(localFileName);
+            finally
+            {
+                //一時ファイル削除
+                System.IO.File.Delete(localFileName);
+            }
 
             // localStream is left open and at its end; the caller owns it and must rewind it
             // before reading.
@@ -790,9 +795,9 @@ namespace Midarel.SCS.Connects
                 if (subDirectories == true)
                 {
                     // With subDirectories the remote name gets only the local root's own folder
-                    // name joined by "\\"; files are taken from the top level of localRoot only,
+                    // name joined by "/"; files are taken from the top level of localRoot only,
                     // and synchronize is not used.
-                    remoteFile = (directory.Name + "\\" + remoteFile);
+                    remoteFile = (directory.Name + "/" + remoteFile);
                 }
 
                 remoteFile = (remoteRoot + remoteFile);

@@ -53,7 +53,7 @@ namespace Midarel.SCS.Connects
 
         /// <summary>
         /// Created on first use around the current session stream, so it must not be read before
-        /// Login; after a new Login it still wraps the old session.
+        /// Login; a new Login drops it, so it then wraps the new session.
         /// </summary>
         public SegmentedStream Stream
         {
@@ -100,6 +100,7 @@ namespace Midarel.SCS.Connects
             this._baseClient.Authenticate(username, password);
 
             this._sessionStream = this._baseClient.StartShell();
+            this._segmentedStream = null;
             // ConnectTimeout is used as the read timeout for the whole shell session, and
             // ReceiveTimeout is not used.
             this._sessionStream.ReadTimeout = this.ConnectTimeout;
@@ -121,8 +122,8 @@ namespace Midarel.SCS.Connects
 
         public void Close()
         {
-            // Throws NullReferenceException when Login has not started a shell.
-            this._sessionStream.Dispose();
+            // There is no shell to dispose when Login has not started one.
+            this._sessionStream?.Dispose();
             this._baseClient.Close();
         }
         #endregion

@@ -84,9 +84,15 @@ namespace Midarel.SCS.Connects
             }
             finally
             {
-                udpClient.DropMulticastGroup(multiCastAddress);
-                // C#側で後片付け
-                udpClient.Close();
+                try
+                {
+                    udpClient.DropMulticastGroup(multiCastAddress);
+                }
+                finally
+                {
+                    // C#側で後片付け
+                    udpClient.Close();
+                }
             }
         }
         #endregion

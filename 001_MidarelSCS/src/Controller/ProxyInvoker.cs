@@ -102,7 +102,10 @@ namespace Midarel.SCS.Controller
             int retry = action.Retry;
             int remain = retry;
             int delay = 1000;
-            int.TryParse(action.Request, out delay);
+            if (!int.TryParse(action.Request, out delay))
+            {
+                delay = 1000;
+            }
 
             System.Net.NetworkInformation.Ping ping = new System.Net.NetworkInformation.Ping();
             bool checkFlag = false;
@@ -153,6 +156,7 @@ namespace Midarel.SCS.Controller
                 }
 
             } while (!checkFlag && remain >= 0);
+            ping.Dispose();
 
             if (!checkFlag && !action.IgnoreException)
             {

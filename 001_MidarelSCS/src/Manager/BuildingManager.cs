@@ -43,7 +43,7 @@ namespace Midarel.SCS.Manager {
                     }
 
                     var caps = line.Split(Convert.ToChar(build.Separator));
-                    if (caps.Length == 0) {
+                    if (line.Length == 0) {
                         continue;
                     }
 

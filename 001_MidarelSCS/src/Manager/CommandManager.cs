@@ -274,6 +274,8 @@ namespace Midarel.SCS.Manager {
                             do {
                                 try {
                                     if (ftpUnits[0].ToLower() == "login") {
+                                        if (ftp != null && ftp.Connected)
+                                            ftp.Close();
                                         ftp = FtpClientFactory.Create(server);
                                         ftp.Timeout = 60000;
                                         ftp.Server = server.Address;
@@ -461,9 +463,7 @@ namespace Midarel.SCS.Manager {
                                             response += remlogin.WaitFor(action.Response);
                                         }
                                         else {
-                                            while (true) {
-                                                response += remlogin.Stream.Read();
-                                            }
+                                            response += remlogin.Stream.Read();
                                         }
                                     }
 

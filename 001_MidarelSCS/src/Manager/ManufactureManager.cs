@@ -55,13 +55,18 @@ namespace Midarel.SCS.Manager
             ArchiveFileCollection entryCollection = new ArchiveFileCollection();
             entryCollection.AddFtpFiles(files);
 
-            Move(entryCollection);
-
-            foreach (var file in files)
+            try
             {
-                if (file.LocalStream != null)
+                Move(entryCollection);
+            }
+            finally
+            {
+                foreach (var file in files)
                 {
-                    file.LocalStream.Close();
+                    if (file.LocalStream != null)
+                    {
+                        file.LocalStream.Close();
+                    }
                 }
             }
         }

@@ -33,7 +33,7 @@ namespace Midarel.SCS.Manager
                         }
 
                         string[] data = contents.Split(Convert.ToChar(template.Separator));
-                        if (data.Length == 0)
+                        if (contents.Length == 0)
                         {
                             continue;
                         }

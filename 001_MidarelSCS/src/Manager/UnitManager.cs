@@ -35,7 +35,7 @@ namespace Midarel.SCS.Manager
 					if (line.StartsWith(template.LineComment)) continue;
 
 					string[] values = line.Split(Convert.ToChar(template.Separator));
-					if (values.Length == 0) continue;
+					if (line.Length == 0) continue;
 
 					FormatEntity format = template.GetTemplate(FormatAreas.Data);
 					if (format.SubValue.Count == 0 || (values.Length != Convert.ToInt32(format.SubValue[0])))

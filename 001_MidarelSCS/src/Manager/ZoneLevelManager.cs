@@ -35,7 +35,7 @@ namespace Midarel.SCS.Manager
 					if (line.StartsWith(template.LineComment)) continue;
 
 					string[] values = line.Split(Convert.ToChar(template.Separator));
-					if (values.Length == 0) continue;
+					if (line.Length == 0) continue;
 
 					FormatEntity format = template.GetTemplate(FormatAreas.Data);
 					if (format.SubValue.Count == 0 || (values.Length != Convert.ToInt32(format.SubValue[0])))
@@ -43,6 +43,7 @@ namespace Midarel.SCS.Manager
 						throw new ApplicationException(Path.GetFileName(filePath));
 					}
 
+					list.Add(new LevelEntity());
 					for (int index = 0; index <= values.Length - 1; index++)
 					{
 						FormatEntity datum = template.Items.GetFormat(FormatAreas.Unit, index.ToString());
@@ -56,7 +57,6 @@ namespace Midarel.SCS.Manager
 								}
 							}
 
-							list.Add(new LevelEntity());
 							ReflectionUtils.SetPropertyValue(datum.Value, list[list.Count - 1], ConvertValue(values[index], datum.Type));
 						}
 					}

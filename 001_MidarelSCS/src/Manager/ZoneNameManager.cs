@@ -47,7 +47,7 @@ namespace Midarel.SCS.Manager
 						if (line.StartsWith(template.LineComment)) continue;
 
 						string[] values = line.Split(Convert.ToChar(template.Separator));
-						if (values.Length == 0) continue;
+						if (line.Length == 0) continue;
 
 						FormatEntity datumFormat = template.GetTemplate(FormatAreas.Data);
 						if (datumFormat.SubValue.Count == 0 || values.Length != Convert.ToInt32(datumFormat.SubValue[0]))
@@ -144,7 +144,7 @@ namespace Midarel.SCS.Manager
 						{
 							var unites = unit.Value.Split(',');
 							string value = string.Empty;
-							value = ReflectionUtils.GetPropertyValue(unites[0], name).ToString();
+							value = Convert.ToString(ReflectionUtils.GetPropertyValue(unites[0], name));
 							if(unites.Length > 1) value = ManufactureValue(unites[1], value, unit.SubValue, false);
 							values[index] = value;
 						}

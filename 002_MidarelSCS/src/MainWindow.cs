@@ -996,11 +996,7 @@ namespace Midarel.SCS
                 }
                 InformationManager informationManager = new InformationManager();
                 this._information = informationManager.Read(filename);
-                if (this._information.SystemModelNo == 0)
-                {
-                    this._information.SystemModelNo = this.Parameter.SystemModelNameEntity.GetDefaultModel(_information.SystemType).No;
-                    this._information.SystemModelName = this.Parameter.SystemModelNameEntity.GetDefaultModel(_information.SystemType).ModelName;
-                }
+                this.SetDefaultModel();
 
                 DefineManager definitionManager = new DefineManager();
                 this._settings = definitionManager.Read(directory, this.GetTargetModel);
@@ -1028,6 +1024,18 @@ namespace Midarel.SCS
         }
 
         /// <summary>
+        /// モデル番号が0の場合、既定のモデルをセットします。
+        /// </summary>
+        private void SetDefaultModel()
+        {
+            if (this._information.SystemModelNo == 0)
+            {
+                this._information.SystemModelNo = this.Parameter.SystemModelNameEntity.GetDefaultModel(_information.SystemType).No;
+                this._information.SystemModelName = this.Parameter.SystemModelNameEntity.GetDefaultModel(_information.SystemType).ModelName;
+            }
+        }
+
+        /// <summary>
         /// ファイルを保存します。
         /// </summary>
         /// <param name="directory">フォルダパス。</param>
@@ -1040,11 +1048,7 @@ namespace Midarel.SCS
             _information = infoManager.Read(file);
             _information.SavePath = directory;
             infoManager.Write(file, _information);
-            if (_information.SystemModelNo == 0)
-            {
-                _information.SystemModelNo = this.Parameter.SystemModelNameEntity.GetDefaultModel(_information.SystemType).No;
-                _information.SystemModelName = this.Parameter.SystemModelNameEntity.GetDefaultModel(_information.SystemType).ModelName;
-            }
+            this.SetDefaultModel();
 
             // Information.defの設定HEXから取得したSystemModelにバージョン名を付けること。
             var version = new Midarel.SCS.Entity.OutputVersionEntity();

@@ -102,9 +102,10 @@ namespace Midarel.SCS.Controller
             int retry = action.Retry;
             int remain = retry;
             int delay = 1000;
-            if (!int.TryParse(action.Request, out delay))
+            int requestDelay;
+            if (int.TryParse(action.Request, out requestDelay))
             {
-                delay = 1000;
+                delay = requestDelay;
             }
 
             System.Net.NetworkInformation.Ping ping = new System.Net.NetworkInformation.Ping();

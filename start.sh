@@ -4,10 +4,10 @@
 # Arguments are passed to the program, e.g. /nosplash.
 set -euo pipefail
 cd "$(dirname "$0")"
-[ -f 002_MidarelSCS/src/bin/Release/Midarel.SCS.exe ] || dotnet build Midarel.slnx -c Release -nologo -v q
+[ -f Midarel.SCS/bin/Release/Midarel.SCS.exe ] || dotnet build Midarel.slnx -c Release -nologo -v q
 bash stubs/controller/start.sh
 trap "bash '$PWD/stubs/controller/start.sh' stop" EXIT
-cd 002_MidarelSCS/src/bin/Release
+cd Midarel.SCS/bin/Release
 export MONO_IOMAP=all
 if [ -n "${DISPLAY:-}" ]; then mono Midarel.SCS.exe "$@"; exit; fi
 xvfb-run -a -s "-screen 0 1280x900x24" mono Midarel.SCS.exe "$@"

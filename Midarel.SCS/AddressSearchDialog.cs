@@ -57,7 +57,6 @@ namespace Midarel.SCS
                     {
                         return;
                     }
-                    Convert.ToString(e.Result);
                     UpdateResultListView((string[])e.Result);
                 }
             }

@@ -85,11 +85,9 @@ namespace Midarel.SCS
 
             #region		**********	開始通知	**********
 
-            sb.AppendLine(string.Format(this.MessageManager.GetMessage((int)MessageID.StartPingResult), arg));
+            sb.AppendLine(string.Format(this.MessageManager.GetMessage(MessageID.StartPingResult), arg));
 
             #endregion
-
-            PSC.Framework.Net.Sockets.Ping p = new PSC.Framework.Net.Sockets.Ping();
 
             #region		**********	pingチェック	**********
 
@@ -108,7 +106,7 @@ namespace Midarel.SCS
                 {
                     sb.AppendLine(
                         string.Format(
-                        this.MessageManager.GetMessage((int)MessageID.SuccessPingResult),
+                        this.MessageManager.GetMessage(MessageID.SuccessPingResult),
                         reply.Address, reply.RoundtripTime, reply.Options?.Ttl));
                     successCount++;
 
@@ -144,7 +142,7 @@ namespace Midarel.SCS
 
             #region		**********	終了通知	**********
 
-            sb.AppendLine(string.Format(this.MessageManager.GetMessage((int)MessageID.EndPingResult), arg));
+            sb.AppendLine(string.Format(this.MessageManager.GetMessage(MessageID.EndPingResult), arg));
 
             #endregion
 
@@ -152,7 +150,7 @@ namespace Midarel.SCS
 
             sb.AppendLine(
                 string.Format(
-                    this.MessageManager.GetMessage((int)MessageID.SummaryPingResult),
+                    this.MessageManager.GetMessage(MessageID.SummaryPingResult),
                     checkCount, successCount, checkCount - successCount, (checkCount - successCount) * 100 / checkCount));
 
             #endregion
@@ -227,7 +225,7 @@ namespace Midarel.SCS
         {
             Trace.Write(ex);
 
-            string msg = this.MessageManager.GetMessage((int)MessageID.UnHandleExecption);
+            string msg = this.MessageManager.GetMessage(MessageID.UnHandleExecption);
             if (string.IsNullOrEmpty(msg))
                 msg = ex.Message;
 
@@ -251,7 +249,7 @@ namespace Midarel.SCS
                 {
                     result.Add(
                         Convert.ToString(value),
-                        this.MessageManager.GetMessage((int)item));
+                        this.MessageManager.GetMessage(item));
                 }
             }
             return result;

@@ -375,12 +375,12 @@ namespace Midarel.SCS
 				}
 				
 				
-				CorrespondenceModel tempModel = (CorrespondenceModel)TargetModelComboBox.SelectedValue;
-				Midarel.Manager.BmsManager tempManager = new Midarel.Manager.BmsManager();
-				Midarel.Entity.BmsEntity tempBms = tempManager.GetBmsEntity(_systemType, tempModel.TargetServerType);
-				if(tempBms != null)
+				CorrespondenceModel currentModel = (CorrespondenceModel)TargetModelComboBox.SelectedValue;
+				Midarel.Manager.BmsManager bmsManager = new Midarel.Manager.BmsManager();
+				Midarel.Entity.BmsEntity bms = bmsManager.GetBmsEntity(_systemType, currentModel.TargetServerType);
+				if(bms != null)
 				{
-					IpAddressNetworkBox.Text = tempBms.DefaultIpAddress;
+					IpAddressNetworkBox.Text = bms.DefaultIpAddress;
 				}
 				
 				ChangeButtonEnabled();
@@ -500,7 +500,7 @@ namespace Midarel.SCS
 			try
 			{
 				// ダウンロードを実行しますか
-				if(MessageManager.Show(201, MessageBoxButtons.YesNo, MessageBoxIcon.Question) != DialogResult.Yes)
+				if(MessageManager.Show(MessageID.M201, MessageBoxButtons.YesNo, MessageBoxIcon.Question) != DialogResult.Yes)
 				{
 					return;
 				}
@@ -508,7 +508,7 @@ namespace Midarel.SCS
 				// ダウンロードフォルダにファイルがある場合、メッセージを表示する。
 				if(File.Exists(Path.Combine(DownloadFolderTextBox.Text, AppUtils.GetAppSetting("Information"))))
 				{
-					if(MessageManager.Show(205, MessageBoxButtons.YesNo, MessageBoxIcon.Question) != DialogResult.Yes)
+					if(MessageManager.Show(MessageID.M205, MessageBoxButtons.YesNo, MessageBoxIcon.Question) != DialogResult.Yes)
 					{
 						return;
 					}
@@ -573,7 +573,7 @@ namespace Midarel.SCS
 							#endregion
 							
 							// ダウンロードが正常にできました
-							MessageManager.Show(204, MessageBoxButtons.OK, MessageBoxIcon.Information);
+							MessageManager.Show(MessageID.M204, MessageBoxButtons.OK, MessageBoxIcon.Information);
 							Parameter.SelectedPath = DownloadFolderTextBox.Text;
 							Parameter.LastSelectionDownload = new InformationEntity {
 								SystemType	 = _information.SystemType,
@@ -592,7 +592,7 @@ namespace Midarel.SCS
 							_progress.Close();
 							
 							// ダウンロードが失敗しました
-							MessageManager.Show(203, MessageBoxButtons.OK, MessageBoxIcon.Error);
+							MessageManager.Show(MessageID.M203, MessageBoxButtons.OK, MessageBoxIcon.Error);
 							break;
 				}
 			}
@@ -601,7 +601,7 @@ namespace Midarel.SCS
 				_progress.Close();
 				
 				// プロジェクト情報が破壊されているので開けません。
-				string m = string.Format(MessageManager.GetMessage(3), Path.GetFileName(ex.FileName));
+				string m = string.Format(MessageManager.GetMessage(MessageID.Error003), Path.GetFileName(ex.FileName));
 				MessageBox.Show(this, m, this.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning);
 			}
 			catch(ApplicationException apex)
@@ -609,7 +609,7 @@ namespace Midarel.SCS
 				_progress.Close();
 				
 				// プロジェクト情報が破壊されているので開けません。
-				string message = MessageManager.GetMessage(2) + "(" + apex.Message + ")";
+				string message = MessageManager.GetMessage(MessageID.Error002) + "(" + apex.Message + ")";
 				MessageBox.Show(this, message, this.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning);
 			}
 			catch
@@ -617,7 +617,7 @@ namespace Midarel.SCS
 				_progress.Close();
 				
 				// ダウンロードが失敗しました
-				MessageManager.Show(203, MessageBoxButtons.OK, MessageBoxIcon.Error);
+				MessageManager.Show(MessageID.M203, MessageBoxButtons.OK, MessageBoxIcon.Error);
 			}
 		}
 		
@@ -707,7 +707,7 @@ namespace Midarel.SCS
 			_tempPath = Path.Combine(Path.GetTempPath(), AppUtils.GetEntryAssembly().GetName().Name);
 			controller.BeginDownload(server, _tempPath);
 			
-			_progress.Message = MessageManager.GetMessage(202);
+			_progress.Message = MessageManager.GetMessage(MessageID.M202);
 			_progress.ShowDialog(this);
 		}
 		

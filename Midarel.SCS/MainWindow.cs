@@ -589,7 +589,7 @@ namespace Midarel.SCS
                     int textByteCount = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(e.Cell.Text);
                     if (e.Cell.Column.MaxLength < textByteCount)
                     {
-                        int cellLength = e.Cell.SelStart;
+                        int selStart = e.Cell.SelStart;
                         try
                         {
                             grid.BeginUpdate();
@@ -602,7 +602,7 @@ namespace Midarel.SCS
                             grid.Reentrant = true;
                             grid.EndUpdate();
                         }
-                        e.Cell.SelStart = cellLength - 1;
+                        e.Cell.SelStart = selStart - 1;
                     }
                     else
                     {
@@ -716,13 +716,13 @@ namespace Midarel.SCS
                     {
                         if (i != e.Cell.Row.Index)
                         {
-                            string beforeName = entities[i].AfterName;
-                            if (string.IsNullOrEmpty(beforeName))
+                            string otherName = entities[i].AfterName;
+                            if (string.IsNullOrEmpty(otherName))
                             {
-                                beforeName = entities[i].Name;
+                                otherName = entities[i].Name;
                             }
 
-                            if (string.Equals(value, beforeName, StringComparison.InvariantCultureIgnoreCase))
+                            if (string.Equals(value, otherName, StringComparison.InvariantCultureIgnoreCase))
                             {
                                 this.MessageManager.Show(MessageID.Warning106, MessageBoxButtons.OK, MessageBoxIcon.Warning);
                                 e.Cancel = true;

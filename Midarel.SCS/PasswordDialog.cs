@@ -35,7 +35,7 @@ namespace Midarel.SCS
 		private void OkActionButton_Click(object sender, EventArgs e)
 		{
 			// 入力エラーのデータがあります。
-			MessageManager.Show((int)MessageID.M012, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+			MessageManager.Show(MessageID.M012, MessageBoxButtons.OK, MessageBoxIcon.Warning);
 			PasswordTextBox.Text = string.Empty;
 			PasswordTextBox.Focus();
 		}

@@ -88,7 +88,7 @@ namespace Midarel.SCS
                 if (File.Exists(fileName))
                 {
                     XmlFileSerializer<CultureEntity> xmlFileSerializer = new XmlFileSerializer<CultureEntity>();
-                    _cultureEntity = xmlFileSerializer.Deserialize(string.Format(fileName));
+                    _cultureEntity = xmlFileSerializer.Deserialize(fileName);
                 }
             }
 

@@ -567,7 +567,7 @@ namespace Midarel.SCS
 			DefineManager manager = new DefineManager();
 			if(_model.DefaultSetting.AvailableUnit)
 			{
-				history.WriteForWifiControll(directory, _settings, indoors);
+				history.WriteForWifiControl(directory, _settings, indoors);
 				manager.WriteForWifiControl(directory, _settings, indoors);
 			}
 			else

@@ -145,7 +145,7 @@ namespace Midarel.SCS.Connects
         /// </summary>
         /// <param name="command">実行するコマンド。</param>
         /// <param name="modifier">コマンド実行に必要な修飾語。</param>
-        /// <param name="throwExeption">コマンド実行に失敗した場合、例外を返すかどうかを示す値。</param>
+        /// <param name="throwException">コマンド実行に失敗した場合、例外を返すかどうかを示す値。</param>
         /// <returns>WinFtp.Invoke</returns>
         /// <exception cref="PSC.Framework.Net.Ftp.FtpRequestException">
         /// サーバアドレスが有効ではない場合。
@@ -153,7 +153,7 @@ namespace Midarel.SCS.Connects
         /// <exception cref="PSC.Framework.Net.Ftp.FtpRequestException">
         /// FTP サーバーに接続していない場合。
         /// </exception>
-        public Invoke Invoke(FtpCommand command, string modifier, bool throwExeption)
+        public Invoke Invoke(FtpCommand command, string modifier, bool throwException)
         {
             // The request is built before connecting so RequireAuthentication can decide whether a
             // connect is needed first.
@@ -209,7 +209,7 @@ namespace Midarel.SCS.Connects
                         }
                     default:
                         {
-                            // Any command not handled above throws; when throwExeption is false
+                            // Any command not handled above throws; when throwException is false
                             // this is swallowed like any other failure.
                             throw new NotImplementedException(request.ToString());
                         }
@@ -217,9 +217,9 @@ namespace Midarel.SCS.Connects
             }
             catch (Exception)
             {
-                // With throwExeption false every failure, NotImplementedException included, is
+                // With throwException false every failure, NotImplementedException included, is
                 // hidden and the caller gets the same empty response as a success.
-                if (throwExeption == true)
+                if (throwException == true)
                 {
                     throw;
                 }
@@ -259,7 +259,7 @@ namespace Midarel.SCS.Connects
                 // generic TimeoutException.
                 t.Start();
                 //Timeoutの指定時間は必ずSFTP接続のタイムアウトの時間より長くしないといけない
-                while ((double)this.Timeout * 1.2 > t.ElapsedMilliseconds)
+                while (this.Timeout * 1.2 > t.ElapsedMilliseconds)
                 {
                     //接続が出来たらループを抜ける
                     if (this._baseConnected == true)
@@ -457,16 +457,16 @@ namespace Midarel.SCS.Connects
                 localFileName = Path.GetFileName(remoteFileName);
             }
 
-            File file1 = null;
+            File file = null;
             // FileMode.Create replaces an existing local file.
             using (FileStream localStream = new FileStream(localFileName, FileMode.Create, FileAccess.Write))
             {
-                file1 = this.Get(remoteFileName, localStream);
+                file = this.Get(remoteFileName, localStream);
                 // The result is built again so it reports the local path and the written length
                 // instead of the stream-based values.
-                file1 = (File)Activator.CreateInstance(typeof(File), BindingFlags.Instance | BindingFlags.NonPublic, null, new object[] { localFileName, remoteFileName, localStream.Length, file1.Count, FtpFileStatus.Transferring }, null);
+                file = (File)Activator.CreateInstance(typeof(File), BindingFlags.Instance | BindingFlags.NonPublic, null, new object[] { localFileName, remoteFileName, localStream.Length, file.Count, FtpFileStatus.Transferring }, null);
             }
-            return file1;
+            return file;
         }
 
         /// <summary>
@@ -737,15 +737,15 @@ namespace Midarel.SCS.Connects
                 remoteFileName = Path.GetFileName(localFileName);
             }
 
-            File file1 = null;
+            File file = null;
             // FileShare.Read lets other readers open the file during the upload but blocks
             // writers.
             using (FileStream localStream = new FileStream(localFileName, FileMode.Open, FileAccess.Read, FileShare.Read))
             {
-                file1 = this.Put(localStream, remoteFileName);
-                file1 = (File)Activator.CreateInstance(typeof(File), BindingFlags.Instance | BindingFlags.NonPublic, null, new object[] { localFileName, remoteFileName, localStream.Length, file1.Count, FtpFileStatus.Transferring }, null);
+                file = this.Put(localStream, remoteFileName);
+                file = (File)Activator.CreateInstance(typeof(File), BindingFlags.Instance | BindingFlags.NonPublic, null, new object[] { localFileName, remoteFileName, localStream.Length, file.Count, FtpFileStatus.Transferring }, null);
             }
-            return file1;
+            return file;
         }
 
         /// <summary>

@@ -174,7 +174,7 @@ namespace Midarel.SCS.Connects
         /// </summary>
         /// <param name="command">実行するコマンド。</param>
         /// <param name="modifier">コマンド実行に必要な修飾語。</param>
-        /// <param name="throwExeption">コマンド実行に失敗した場合、例外を返すかどうかを示す値。</param>
+        /// <param name="throwException">コマンド実行に失敗した場合、例外を返すかどうかを示す値。</param>
         /// <returns>WinFtp.Invoke</returns>
         /// <exception cref="PSC.Framework.Net.Ftp.FtpRequestException">
         /// サーバアドレスが有効ではない場合。
@@ -182,10 +182,10 @@ namespace Midarel.SCS.Connects
         /// <exception cref="PSC.Framework.Net.Ftp.FtpRequestException">
         /// FTP サーバーに接続していない場合。
         /// </exception>
-        public Invoke Invoke(FtpCommand command, string modifier, bool throwExeption)
+        public Invoke Invoke(FtpCommand command, string modifier, bool throwException)
         {
-            // Whether failures are swallowed depends on FtpClient's handling of throwExeption.
-            return this._baseClient.Invoke(command, modifier, throwExeption);
+            // Whether failures are swallowed depends on FtpClient's handling of throwException.
+            return this._baseClient.Invoke(command, modifier, throwException);
         }
 
         public void ApplyExtension()
@@ -248,8 +248,7 @@ namespace Midarel.SCS.Connects
         /// </exception>
         public Listing List(string searchPattern, bool full)
         {
-            // The pattern is passed as given; the SFTP wrapper instead treats it as a regex, so
-            // the same pattern can match differently in the two wrappers.
+            // The pattern is passed as given, to the FTP server; the SFTP wrapper matches '*' and '?' itself.
             return this._baseClient.List(searchPattern, full);
         }
 

@@ -15,7 +15,7 @@ namespace Midarel.SCS.Connects
         
         Invoke Invoke(FtpCommand command);
         Invoke Invoke(FtpCommand command, string modifier);
-        Invoke Invoke(FtpCommand command, string modifier, bool throwExeption);
+        Invoke Invoke(FtpCommand command, string modifier, bool throwException);
         void ApplyExtension();
         void Clear();
         void Clear(int milliseconds);

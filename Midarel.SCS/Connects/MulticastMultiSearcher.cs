@@ -13,7 +13,7 @@ namespace Midarel.SCS.Connects
         private readonly byte[] Data = new byte[] { 0xff, 0x10, 0x48, 0x02, 0x00 };
         private readonly string DetectingTarget = "BMS-IWF0320";
 
-        private readonly int RecieveTime = 10000; // 受信に利用する準備時間(ms)
+        private readonly int ReceiveTime = 10000; // 受信に利用する準備時間(ms)
         private readonly int ListenerTimeout = 3000; // 受信方向のタイムアウト(ms)
         
         #region "メソッド"
@@ -29,10 +29,10 @@ namespace Midarel.SCS.Connects
                 udpClient.MulticastLoopback = true;
                 udpClient.Send(Data, Data.Length, new IPEndPoint(IPAddress.Parse(Multicast), RemotePort));
 
-                udpClient.Client.ReceiveTimeout = RecieveTime;
+                udpClient.Client.ReceiveTimeout = ReceiveTime;
                 udpClient.Client.ReceiveTimeout = ListenerTimeout;
 
-                var leftTime = (long)RecieveTime;
+                var leftTime = (long)ReceiveTime;
                 var sw = new Stopwatch();
                 sw.Reset();
                 while(leftTime > 0) // 10秒経過後終了

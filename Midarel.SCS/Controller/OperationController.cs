@@ -72,29 +72,29 @@ namespace Midarel.SCS.Controller
             d.BeginInvoke(server, directory, null, null);
         }
 
-        private void Upload(ServerEntity server, string filePath)
+        private void Upload(ServerEntity server, string directory)
         {
             try
             {
-                if(!Directory.Exists(filePath))
+                if(!Directory.Exists(directory))
                 {
                     throw new ApplicationException();
                 }
 
-                server.State = (object)filePath;
+                server.State = directory;
                 OnStatusChanged(EventType.UploadStart.ToInt(), server, null);
                 ProxyInvoker invoker = new ProxyInvoker();
                 invoker.StatusChanged += _statusChanged;
                 invoker.ActionExecution += _actionExecution;
                 invoker.SynchronizingObject = SynchronizingObject;
-                invoker.WorkDirectory = filePath;
+                invoker.WorkDirectory = directory;
 
                 CommandManager manager = new CommandManager(invoker);
                 manager.StatusChanged += _statusChanged;
                 manager.ProgressChanged += _progressChanged;
                 manager.ActionExecution += _actionExecution;
                 manager.SynchronizingObject = SynchronizingObject;
-                manager.WorkDirectory = filePath;
+                manager.WorkDirectory = directory;
                 manager.Messages = Messages;
                 manager.Load();
                 manager.Execute(Operation.Upload.ToInt(), server);

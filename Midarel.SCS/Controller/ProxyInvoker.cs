@@ -147,7 +147,7 @@ namespace Midarel.SCS.Controller
                     new ActionEntity()
                     {
                         Service = action.Service,
-                        Request = string.Format("Echo OK:{0} / PingCheck OK:{1} TimeRemain:{2}sec", pingOK, checkFlag, (int)remain)
+                        Request = string.Format("Echo OK:{0} / PingCheck OK:{1} TimeRemain:{2}sec", pingOK, checkFlag, remain)
                     },
                     null);
 

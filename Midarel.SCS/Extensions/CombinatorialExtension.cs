@@ -53,9 +53,9 @@ namespace Midarel.SCS.Extensions
 				throw new ArgumentNullException("method");
 			}
 
-			var func = source.Select((x, i) => new { value = x, index = i });
+			var indexed = source.Select((x, i) => new { value = x, index = i });
 
-			foreach (var value in func)
+			foreach (var value in indexed)
 			{
 				method(value.value, value.index);
 			}

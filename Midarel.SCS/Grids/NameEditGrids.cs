@@ -85,18 +85,18 @@ namespace Midarel.SCS.Grids
 			{
 				_grid.BeginUpdate();
 
-				Midarel.Entity.BmsEntity _bmsEntity = new BmsManager().GetBmsEntity(this._systemType, this._serverType);
-				this._grid.ExclusionString = _bmsEntity.ExclusionString;
+				Midarel.Entity.BmsEntity bmsEntity = new BmsManager().GetBmsEntity(this._systemType, this._serverType);
+				this._grid.ExclusionString = bmsEntity.ExclusionString;
 
-				bool flg = (_grid.DisplayLayout.Bands[0].Columns.Count > NameEditGridsColumns.AfterName.ToInt());
-				if (flg)
+				bool hasAfterNameColumn = (_grid.DisplayLayout.Bands[0].Columns.Count > NameEditGridsColumns.AfterName.ToInt());
+				if (hasAfterNameColumn)
 				{
 					// 変換後 列
 					_grid.DisplayLayout.Bands[0].Columns[NameEditGridsColumns.AfterName.ToInt()].MaxLength = GetMaxLength();
 				}
 				_grid.DataSource = _names;
 
-				if (_grid.Rows.Count > 0 && flg)
+				if (_grid.Rows.Count > 0 && hasAfterNameColumn)
 				{
 					_grid.ActiveCell = _grid.Rows[0].Cells[NameEditGridsColumns.AfterName.ToInt()];
 				}

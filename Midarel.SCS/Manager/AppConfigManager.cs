@@ -61,11 +61,11 @@ namespace Midarel.SCS.Manager {
             };
             appSettings.SectionInformation.ForceSave = true;
             foreach (var element in pathSettings) {
-                var directory = element.Key.Value.Split('\\');
-                if (2 < directory.Length) {
-                    directory[1] = element.Value;
+                var segments = element.Key.Value.Split('\\');
+                if (2 < segments.Length) {
+                    segments[1] = element.Value;
                 }
-                element.Key.Value = string.Join("\\", directory);
+                element.Key.Value = string.Join("\\", segments);
             }
             configuration.Save(ConfigurationSaveMode.Full);
         }

@@ -42,30 +42,30 @@ namespace Midarel.SCS.Manager {
                         continue;
                     }
 
-                    var caps = line.Split(Convert.ToChar(build.Separator));
+                    var values = line.Split(Convert.ToChar(build.Separator));
                     if (line.Length == 0) {
                         continue;
                     }
 
                     var block = build.GetTemplate(FormatAreas.Block);
                     if (block.SubValue.Count == 0 ||
-                        caps.Length != Convert.ToInt32(block.SubValue[0])) {
+                        values.Length != Convert.ToInt32(block.SubValue[0])) {
                         //場構造構成情報の取得に失敗
                         throw new ApplicationException(Path.GetFileName(path));
                     }
 
-                    for (var index = 0; index <= caps.Length - 1; index++) {
+                    for (var index = 0; index <= values.Length - 1; index++) {
                         var field = build.Items.GetFormat(FormatAreas.Field, index.ToString());
                         if (field == null) {
                             continue;
                         }
                         if (field.Type.ToLowerInvariant().Equals("string") &&
-                            string.IsNullOrEmpty(caps[index])) {
+                            string.IsNullOrEmpty(values[index])) {
                             //場構造構成情報の取得に失敗
                             throw new ApplicationException(Path.GetFileName(path));
                         }
 
-                        ReflectionUtils.SetPropertyValue(field.Value, component, this.ConvertValue(caps[index], field.Type));
+                        ReflectionUtils.SetPropertyValue(field.Value, component, this.ConvertValue(values[index], field.Type));
                     }
                 }
             }

@@ -168,7 +168,7 @@ namespace Midarel.SCS.Manager {
                         using (var memory = new MemoryStream(work.ToArray())) {
                             // Binフォルダー配下のファイルから読み込む場合
                             var serializer = new XmlFileSerializer<Command>();
-                            this._command = (Command)serializer.Deserialize(memory);
+                            this._command = serializer.Deserialize(memory);
                         }
                     }
                 }
@@ -221,7 +221,7 @@ namespace Midarel.SCS.Manager {
                     var action = actions[phase];
 
                     if (!string.IsNullOrEmpty(action.Progress) && this._messages.ContainsKey(action.Progress)) {
-                        this.OnProgressChange(Convert.ToInt32(phase * 100 / actions.Count), this._messages[action.Progress]);
+                        this.OnProgressChange(phase * 100 / actions.Count, this._messages[action.Progress]);
                     }
 
                     // アクションの実行
@@ -604,7 +604,7 @@ namespace Midarel.SCS.Manager {
                         // 処理を中止して以降のスクリプトを実行しないようにしています。
                         throw new ScriptException(action);
                     }
-                    this.OnProgressChange(Convert.ToInt32((phase + 1) * 100 / actions.Count));
+                    this.OnProgressChange((phase + 1) * 100 / actions.Count);
                 }
 
                 // 全工程終了後に指定したメッセージを出力する

@@ -53,7 +53,7 @@ namespace Midarel.SCS.Manager
         /// </summary>
         /// <param name="directory"></param>
         /// <param name="setting"></param>
-        public void WriteForWifiControll(string directory, Settings setting, List<ComparisonEntity> indoors)
+        public void WriteForWifiControl(string directory, Settings setting, List<ComparisonEntity> indoors)
         {
             WriteHeader(directory);
 
@@ -81,7 +81,7 @@ namespace Midarel.SCS.Manager
                 #region 日付
                 string dateFormat = template.Items.GetFormatValue(FormatAreas.Infomation);
 
-                sw.Write(string.Format(dateFormat, DateTime.Now, DateTime.Now, System.Environment.MachineName.ToString(), System.Environment.UserName));
+                sw.Write(string.Format(dateFormat, DateTime.Now, DateTime.Now, System.Environment.MachineName, System.Environment.UserName));
                 #endregion
 
                 #region ヘッダー

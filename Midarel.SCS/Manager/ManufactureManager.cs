@@ -148,9 +148,9 @@ namespace Midarel.SCS.Manager
                 }
             }
 
-            ArchiveFileCollection entryCollection2 = new ArchiveFileCollection();
-            entryCollection2.AddRange(work.Values);
-            return entryCollection2;
+            ArchiveFileCollection sortedEntries = new ArchiveFileCollection();
+            sortedEntries.AddRange(work.Values);
+            return sortedEntries;
         }
 
     }

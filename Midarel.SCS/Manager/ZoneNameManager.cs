@@ -55,7 +55,7 @@ namespace Midarel.SCS.Manager
 							throw new ApplicationException(Path.GetFileName(filePath));
 						}
 
-						ZoneNameEntity configuratedName = new ZoneNameEntity();
+						ZoneNameEntity zoneName = new ZoneNameEntity();
 
 						for (int index = 0; index <= values.Length - 1; index++)
 						{
@@ -87,11 +87,11 @@ namespace Midarel.SCS.Manager
 									}
 								}
 
-								ReflectionUtils.SetPropertyValue(unit.Value, configuratedName, ConvertValue(values[index], unit.Type));
+								ReflectionUtils.SetPropertyValue(unit.Value, zoneName, ConvertValue(values[index], unit.Type));
 							}
 						}
 
-						names.Add(configuratedName);
+						names.Add(zoneName);
 					}
 				}
 
@@ -142,10 +142,9 @@ namespace Midarel.SCS.Manager
 						FormatEntity unit = template.Items.GetFormat(FormatAreas.Unit, index.ToString());
 						if (unit != null)
 						{
-							var unites = unit.Value.Split(',');
-							string value = string.Empty;
-							value = Convert.ToString(ReflectionUtils.GetPropertyValue(unites[0], name));
-							if(unites.Length > 1) value = ManufactureValue(unites[1], value, unit.SubValue, false);
+							var unitParts = unit.Value.Split(',');
+							string value = Convert.ToString(ReflectionUtils.GetPropertyValue(unitParts[0], name));
+							if(unitParts.Length > 1) value = ManufactureValue(unitParts[1], value, unit.SubValue, false);
 							values[index] = value;
 						}
 					}
@@ -214,9 +213,9 @@ namespace Midarel.SCS.Manager
 					}
 				}
 
-				string putEncode = string.Format(template.GetTemplateValue(FormatAreas.Data, "-1"), values);
+				string dataLine = string.Format(template.GetTemplateValue(FormatAreas.Data, "-1"), values);
 
-				writer.Write(putEncode.Replace("\\t", Environment.NewLine));
+				writer.Write(dataLine.Replace("\\t", Environment.NewLine));
 				writer.Write(template.GetTemplateValue(FormatAreas.Footer, "-1"));
 			}
 		}

@@ -98,13 +98,13 @@ Namespace Entity
             End Get
         End Property
 
-        Default Public ReadOnly Property IsConnected(ByVal systemName As String) As Boolean
+        Default Public ReadOnly Property IsConnected(ByVal lineName As String) As Boolean
             Get
                 For Each connectSystem As ConnectSystemEntity In _connectSystemCollection
                     ' String.Equals is ordinal and case-sensitive, so "A1" does not match "a1".
                     ' Every LineName in the list must be set, because the method is called on each
                     ' one.
-                    If connectSystem.LineName.Equals(systemName) Then Return True
+                    If connectSystem.LineName.Equals(lineName) Then Return True
                 Next
                 Return False
             End Get

@@ -14,7 +14,7 @@ Namespace Entity
         ''' Customer starts empty to match its DefaultValue, so an empty value is left out of the
         ''' XML and reads back as empty.
         ''' </summary>
-        Private _countryType As String = String.Empty
+        Private _customer As String = String.Empty
         ''' <summary>
         ''' The collection properties have no setter, so these instances are created here and kept
         ''' for the object's lifetime. XML deserialization and Clone fill them by adding items
@@ -49,10 +49,10 @@ Namespace Entity
         <DefaultValue("")> _
         Public Property Customer() As String
             Get
-                Return _countryType
+                Return _customer
             End Get
             Set(ByVal value As String)
-                _countryType = value
+                _customer = value
             End Set
         End Property
 
@@ -665,9 +665,7 @@ Namespace Entity
 #Region " IEquatable(EquipmentEntity)成员 "
 
         Public Overloads Function Equals(ByVal other As EquipmentEntity) As Boolean Implements IEquatable(Of EquipmentEntity).Equals
-            Dim result As Boolean
-
-            Return result
+            Return False
         End Function
 
 #End Region

@@ -122,10 +122,10 @@ Namespace Entity
         ''' <remarks></remarks>
         Private Function CloneableClone() As Object Implements System.ICloneable.Clone
             Dim copy As New FileMappingCollection
-            For Each ping As FileMappingEntity In Me
+            For Each mapping As FileMappingEntity In Me
                 ' Every entry is cloned, so changes to the copy's entries do not reach this
                 ' collection.
-                copy.Add(ping.Clone)
+                copy.Add(mapping.Clone)
             Next
             Return copy
         End Function

@@ -40,7 +40,7 @@ Namespace Entity
         ''' ※現在相違はないが後々相違が出た場合のために実装
         ''' </summary>
         ''' <remarks></remarks>
-        Private _fileOparation As FileOperation = FileOperation.None
+        Private _fileOperation As FileOperation = FileOperation.None
 
 
         ''' <summary>
@@ -124,10 +124,10 @@ Namespace Entity
         <DefaultValue(FileOperation.None)> _
         Public Property FileOperation() As FileOperation
             Get
-                Return Me._fileOparation
+                Return Me._fileOperation
             End Get
             Set(ByVal value As FileOperation)
-                Me._fileOparation = value
+                Me._fileOperation = value
             End Set
         End Property
 

@@ -899,7 +899,7 @@ Public Class OutdoorSetting
 	End Function
 	
 	''' <summary>合同配線名コンペア（昇順）</summary>
-	Public Shared Function ConpareWiringSystem(ByVal x As OutdoorSetting, ByVal y As OutdoorSetting) As Integer
+	Public Shared Function CompareWiringSystem(ByVal x As OutdoorSetting, ByVal y As OutdoorSetting) As Integer
 		' Both settings must be non-null, and x.WiringSystem must not be Nothing. The constructors
 		' set it to String.Empty, which sorts before any non-empty name. String.CompareTo is
 		' culture-sensitive.

@@ -153,7 +153,7 @@ Public Class OutdoorSettingCollection
         '-- 内部変数宣言 --
 		Dim Outdoor As OutdoorSetting
 		Dim ChildOutdoor As OutdoorSetting
-		Dim Capcity As OutdoorCapacity
+		Dim capacity As OutdoorCapacity
 		Dim Index As Integer
 		'-- 屋外機 --
         '-- マルチおよび別置メカエコノミー --
@@ -162,13 +162,13 @@ Public Class OutdoorSettingCollection
 			' its ModelNo or FileWrite, and each one is expanded into children the same way.
 			If Outdoor.Server = serverNo Then
 				list.Add(Outdoor)
-				Capcity = equipment.GetOutdoorCapacity(Outdoor.UnitType, Outdoor.CapacityNo)
-				For Index = 1 To Capcity.CombinedModel.Count - 1
+				capacity = equipment.GetOutdoorCapacity(Outdoor.UnitType, Outdoor.CapacityNo)
+				For Index = 1 To capacity.CombinedModel.Count - 1
 					ChildOutdoor = Outdoor.Clone()
 					ChildOutdoor.No = Outdoor.No + Index
 					ChildOutdoor.ParentID = Outdoor.No
 					ChildOutdoor.ModelNo = Index + 1
-					ChildOutdoor.ModelName = Capcity.CombinedModel(Index)
+					ChildOutdoor.ModelName = capacity.CombinedModel(Index)
 					list.Add(ChildOutdoor)
 				Next
 			End If
@@ -229,7 +229,7 @@ Public Class OutdoorSettingCollection
 	Public Sub SortByWiringSystem()
 		' Sorts this collection in place by wiring name. Every element must be non-null with a
 		' non-null WiringSystem, or the comparison throws.
-		Dim mySort As Comparison(Of OutdoorSetting) = AddressOf OutdoorSetting.ConpareWiringSystem
+		Dim mySort As Comparison(Of OutdoorSetting) = AddressOf OutdoorSetting.CompareWiringSystem
 		MyBase.Sort(mySort)
 	End Sub
 	

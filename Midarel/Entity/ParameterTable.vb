@@ -43,11 +43,11 @@ Namespace Entity
                 .X2 = Me.X2
                 ' Epc is copied into a new array, so changing the clone's values leaves this
                 ' table's array unchanged. An empty array stays empty.
-                Dim up As New List(Of Integer)
+                Dim epcValues As New List(Of Integer)
                 For i As Integer = 0 To Me.Epc.Length - 1
-                    up.Add(Me.Epc(i))
+                    epcValues.Add(Me.Epc(i))
                 Next
-                .Epc = up.ToArray
+                .Epc = epcValues.ToArray
             End With
             Return r
         End Function

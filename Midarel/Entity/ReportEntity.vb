@@ -42,7 +42,7 @@ Namespace Entity
 			Dim last As Integer
 			Dim dx As Integer
 
-			Dim target As Long = CLng(0)
+			Dim target As Long = 0
 			' With Motorola order the first byte is most significant; otherwise the last byte is.
 			' Example: bytes 01 02 give 258 for Motorola and 513 otherwise.
 			first = CInt(IIf(order = ByteOrders.Motorola, 0, (count - 1)))

@@ -502,8 +502,8 @@ Namespace Entity
             Dim [end] As DateTime
 
             Dim interval() As String
-            Dim desc As Integer
-            Dim asce As Integer
+            Dim minutesBefore As Integer
+            Dim minutesAfter As Integer
 
             For i As Integer = 0 To Me._prohibitedTime.Length - 1
                 If String.IsNullOrEmpty(Me._prohibitedTime(i)) Then Continue For
@@ -514,21 +514,21 @@ Namespace Entity
                     ' because interval(1) is read unconditionally.
                     interval = mValues(i).Split(New Char() {"-"c})
 
-                    desc = 0
+                    minutesBefore = 0
                     ' An unparsable number counts as 0, and a "0-0" entry disables that slot's
                     ' window.
-                    Integer.TryParse(interval(0), desc)
+                    Integer.TryParse(interval(0), minutesBefore)
 
-                    asce = 0
-                    Integer.TryParse(interval(1), asce)
+                    minutesAfter = 0
+                    Integer.TryParse(interval(1), minutesAfter)
 
-                    If desc <> 0 OrElse asce <> 0 Then
+                    If minutesBefore <> 0 OrElse minutesAfter <> 0 Then
                         ' Both times parse onto today's date, so begin lands on yesterday when
-                        ' desc reaches back past midnight.
+                        ' minutesBefore reaches back past midnight.
                         t = DateTime.Parse(value)
 
-                        begin = DateTime.Parse(Me._prohibitedTime(i)).AddMinutes(-desc)
-                        [end] = DateTime.Parse(Me._prohibitedTime(i)).AddMinutes(asce)
+                        begin = DateTime.Parse(Me._prohibitedTime(i)).AddMinutes(-minutesBefore)
+                        [end] = DateTime.Parse(Me._prohibitedTime(i)).AddMinutes(minutesAfter)
 
                         ' TimeSpan.Days truncates, so only a gap of 24 hours or more shifts t back
                         ' a day. This lets a time before midnight fall into a window that wraps
@@ -646,8 +646,8 @@ Namespace Entity
             Dim [end] As DateTime
 
             Dim interval() As String
-            Dim desc As Integer
-            Dim asce As Integer
+            Dim minutesBefore As Integer
+            Dim minutesAfter As Integer
 
             For i As Integer = 0 To Me._prohibitedTime.Length - 1
                 If String.IsNullOrEmpty(Me._prohibitedTime(i)) Then Continue For
@@ -656,20 +656,20 @@ Namespace Entity
                 If mValues.Length - 1 >= i Then
                     interval = mValues(i).Split(New Char() {"-"c})
 
-                    desc = 0
-                    Integer.TryParse(interval(0), desc)
+                    minutesBefore = 0
+                    Integer.TryParse(interval(0), minutesBefore)
 
-                    asce = 0
-                    Integer.TryParse(interval(1), asce)
+                    minutesAfter = 0
+                    Integer.TryParse(interval(1), minutesAfter)
 
-                    If desc <> 0 OrElse asce <> 0 Then
+                    If minutesBefore <> 0 OrElse minutesAfter <> 0 Then
                         ' t is re-parsed from value on each pass. A time pushed out of one window
                         ' is therefore checked only against later slots, and a push into an
                         ' earlier slot's window stays.
                         t = DateTime.Parse(value)
 
-                        begin = DateTime.Parse(Me._prohibitedTime(i)).AddMinutes(-desc)
-                        [end] = DateTime.Parse(Me._prohibitedTime(i)).AddMinutes(asce)
+                        begin = DateTime.Parse(Me._prohibitedTime(i)).AddMinutes(-minutesBefore)
+                        [end] = DateTime.Parse(Me._prohibitedTime(i)).AddMinutes(minutesAfter)
 
                         If t.Subtract(begin).Days > 0 Then
                             t = t.AddDays(-1)
@@ -692,7 +692,7 @@ Namespace Entity
                 ' Zero-padded "HH:mm" strings compare in time order. When the moved monthly time
                 ' sorts before DailyReport, the day advances by one and wraps past 31. Example:
                 ' with DailyReport "01:00" and a new time of "00:06", No 31 becomes 32 and then 1.
-                If kind = 2 AndAlso Me.DailyReport > value Then
+                If kind = Scheduling.Monthly AndAlso Me.DailyReport > value Then
                     schedule.No += 1
                     If schedule.No = 0 OrElse schedule.No > 31 Then schedule.No = 1
                 End If

@@ -68,7 +68,7 @@ Namespace Entity
             For Each channel In Me.Channels
                 If (channel.IOFunction = functionType) Then list.Add(channel)
             Next
-            Return DirectCast(list.ToArray, Channel())
+            Return list.ToArray
         End Function
 
         ''' <summary>
@@ -82,8 +82,8 @@ Namespace Entity
         End Function
         Protected Function CloneableClone() As Object
 
-            Dim hdr As New RelayInterface
-            With hdr
+            Dim copy As New RelayInterface
+            With copy
                 .InterfaceNo = Me._interfaceNo
 
                 ' An interface with no channels yields an empty copy; each channel is cloned so
@@ -94,12 +94,12 @@ Namespace Entity
                 Next
                 .Channels = chs
             End With
-            Return hdr
+            Return copy
         End Function
         ''' <summary>
         ''' ICloneable is implemented privately so callers normally get the typed Clone.
         ''' </summary>
-        Private Function Clone1() As Object Implements ICloneable.Clone
+        Private Function ICloneable_Clone() As Object Implements ICloneable.Clone
             Return Me.CloneableClone()
 
         End Function
@@ -300,8 +300,8 @@ Namespace Entity
         Public Function CloneableClone() As Object
             ' The new instance starts with the WebBased layout; every array below is replaced
             ' except BuiltInIOInterface, which keeps its single element.
-            Dim hdr As New ServerSetting
-            With hdr
+            Dim copy As New ServerSetting
+            With copy
                 .No = Me._no
                 .MasterName = Me._masterName
                 .Name = Me._name
@@ -343,9 +343,9 @@ Namespace Entity
                 Next
 
             End With
-            Return hdr
+            Return copy
         End Function
-        Private Function Clone1() As Object Implements ICloneable.Clone
+        Private Function ICloneable_Clone() As Object Implements ICloneable.Clone
             Return Me.CloneableClone()
         End Function
 #Region " IComparable "
@@ -371,16 +371,16 @@ Namespace Entity
         Public Overloads Function Clone() As ServerSettingCollection
             Return DirectCast(Me.CloneableClone(), ServerSettingCollection)
         End Function
-        Private Function Clone1() As Object Implements ICloneable.Clone
+        Private Function ICloneable_Clone() As Object Implements ICloneable.Clone
 
-            Dim hdr As New ServerSettingCollection
+            Dim copy As New ServerSettingCollection
             For Each Item As ServerSetting In Me
                 ' Each setting is cloned, so the new collection shares no ServerSetting with this
                 ' one.
-                hdr.Add(Item.Clone)
+                copy.Add(Item.Clone)
             Next
 
-            Return hdr
+            Return copy
         End Function
 
     End Class

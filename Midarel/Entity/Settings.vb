@@ -693,16 +693,16 @@ Public Class Settings
             End Select
 
             For j As Integer = 0 To interfaces.Count - 1
-                Dim pulseIF As RelayInterface = interfaces(j)
-                For ch As Integer = 0 To pulseIF.Channels.Length - 1
+                Dim io As RelayInterface = interfaces(j)
+                For ch As Integer = 0 To io.Channels.Length - 1
                     ' Every channel with any function assigned advances the serial here. The
                     ' Compliant and TSC numbering count only channels set to ioFunction.
-                    If pulseIF.Channels(ch).IOFunction <> IOFunctions.None Then
+                    If io.Channels(ch).IOFunction <> IOFunctions.None Then
                         ' This uses a fixed slot layout of 4 interfaces per server and 8 channels
                         ' per interface, separate from GetInterfaceUniqueNo. Server 1, interface
                         ' 2, channel 3 gives ((1 * 4 + 2) * 8) + 3 + 1 = 52.
-                        Dim valueOf As Integer = ((i * 4 + j) * 8) + ch + 1
-                        If valueOf = channelNo Then
+                        Dim slotNo As Integer = ((i * 4 + j) * 8) + ch + 1
+                        If slotNo = channelNo Then
                             Return result
                         End If
                         result += 1

@@ -857,9 +857,9 @@ Public Class SystemSetting
             ' An element-by-element copy gives the clone its own array, so editing one setting's
             ' contacts does not change the other. An empty array gives an empty copy because
             ' values(-1) has no elements. If Contacts is Nothing, Length throws.
-            Dim langth = _contacts.Length
-            Dim values(langth - 1) As String
-            For i As Integer = 0 To langth - 1
+            Dim length = _contacts.Length
+            Dim values(length - 1) As String
+            For i As Integer = 0 To length - 1
                 values(i) = _contacts(i)
             Next
             .Contacts = values

@@ -113,9 +113,9 @@ Namespace Common.Util
             separators.Add(",")
 
             '指定雙引號包含的文本是一個完整的字段
-            Dim quates As New List(Of String)
-            quates.Add("""")
-            Return SplitData(line, separators, quates)
+            Dim quotes As New List(Of String)
+            quotes.Add("""")
+            Return SplitData(line, separators, quotes)
         End Function
 
         ''' <summary>
@@ -123,10 +123,10 @@ Namespace Common.Util
         ''' </summary>
         ''' <param name="line">要分離的字符串</param>
         ''' <param name="separator">分隔符</param>
-        ''' <param name="quate">引號</param>
+        ''' <param name="quote">引號</param>
         Public Shared Function SplitData(ByVal line As String,
                                          ByVal separator As String,
-                                         ByVal quate As String) As String()
+                                         ByVal quote As String) As String()
             '設置用戶指定的分隔符
             Dim separators As New List(Of String)
             ' Only a single-character separator can match, because the line is compared one
@@ -136,9 +136,9 @@ Namespace Common.Util
             '用戶指定的用於標識字段數值的前掩碼 Mask
             '一般用雙引號 "  數值  "
             '有些用 \
-            Dim quates As New List(Of String)
-            quates.Add(quate)
-            Return SplitData(line, separators, quates)
+            Dim quotes As New List(Of String)
+            quotes.Add(quote)
+            Return SplitData(line, separators, quotes)
         End Function
 
         ''' <summary>
@@ -146,11 +146,11 @@ Namespace Common.Util
         ''' </summary>
         ''' <param name="line">源文本字符串</param>
         ''' <param name="separators">分隔符</param>
-        ''' <param name="quates">前掩碼標識符</param>
+        ''' <param name="quotes">前掩碼標識符</param>
         ''' <returns>分離后的文本數組</returns>
         Public Shared Function SplitData(ByVal line As String,
                                          ByVal separators As List(Of String),
-                                         ByVal quates As List(Of String)) As String()
+                                         ByVal quotes As List(Of String)) As String()
 
             '表單上的字段數，建立字段數組
             Dim fields As New List(Of String)
@@ -179,7 +179,7 @@ Namespace Common.Util
                         ' value is never added. The quote characters themselves are dropped.
                         current_value = String.Empty
                     End If
-                ElseIf quates.Contains(current_char) Then
+                ElseIf quotes.Contains(current_char) Then
                     '當前的值是否是一個前掩碼包圍符
                     '如果處於前掩碼範圍內，表示結束的符號
                     inside_quotes = Not inside_quotes
